@@ -1,0 +1,67 @@
+''' <summary>
+'''   Termine utilisé dans tout l'application globalement
+''' </summary>
+Module modGlobal
+
+#Region "Types"
+    ''' <summary>
+    '''   3 types de documents pris en charge
+    ''' </summary>
+    ''' <remarks>Valeur correspondent aux valeurs allant de 0 à 2</remarks>
+    Friend Enum DocumentTypes
+        Excel
+        Word
+        PowerPoint
+    End Enum
+
+    Friend Enum XMLParts
+        None
+        QAT12
+        RibbonX12
+        RibbonX14
+        LastEntry
+    End Enum
+
+    Friend Enum ImageSizes
+        Small
+        Large
+    End Enum
+
+    Friend Enum ImageTypes
+        CustomUI
+        Media
+    End Enum
+
+#End Region
+
+#Region "Fonctions"
+    Friend Function _IsValidImage(ByVal fileName As String)
+        Try
+            Dim tmpImage As System.Drawing.Image
+
+            tmpImage = System.Drawing.Image.FromFile(fileName)
+            Return True
+        Catch ex As OutOfMemoryException
+            ' Image.FromFile reports an unreadable or unsupported image format this way; a missing
+            ' file raises FileNotFoundException, which is not caught here.
+            Return False
+        End Try
+
+    End Function
+
+    Friend Function _IsValidDocument(ByVal fileName As String) As Boolean
+        Dim sExt As String = System.IO.Path.GetExtension(fileName).Replace(".", "")
+
+        ' Only the prefix is checked, case-sensitively: "docx", "xlsm" and "potx" pass, "DOCX"
+        ' does not. A file with no extension fails every test.
+        If sExt.StartsWith("xl") Or sExt.StartsWith("do") Or _
+        sExt.StartsWith("pp") Or sExt.StartsWith("po") Then
+            Return True
+        Else
+            Return False
+        End If
+    End Function
+
+#End Region
+
+End Module
