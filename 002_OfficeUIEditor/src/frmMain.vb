@@ -216,19 +216,19 @@ Public Class frmMain
     End Sub
 
     Private Sub miPowerPoint2007File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miPowerPoint2007File.Click
-        _GeneratePresentation(New Office.Document.PowerPoint(Office.Document.PowerPoint.ePPVersions.PP2007))
+        _GeneratePresentation(New Office.Document.PowerPoint(Office.Document.PowerPoint.ePPVersions.xl2007))
     End Sub
 
     Private Sub miPowerPoint2010File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miPowerPoint2010File.Click
-        _GeneratePresentation(New Office.Document.PowerPoint(Office.Document.PowerPoint.ePPVersions.PP2010))
+        _GeneratePresentation(New Office.Document.PowerPoint(Office.Document.PowerPoint.ePPVersions.xl2010))
     End Sub
 
     Private Sub miWord2007File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miWord2007File.Click
-        _GenerateDocument(New Office.Document.Word(Office.Document.Word.eWDVersions.WD2007))
+        _GenerateDocument(New Office.Document.Word(Office.Document.Word.eWDVersions.xl2007))
     End Sub
 
     Private Sub miWord2010File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miWord2010File.Click
-        _GenerateDocument(New Office.Document.Word(Office.Document.Word.eWDVersions.WD2010))
+        _GenerateDocument(New Office.Document.Word(Office.Document.Word.eWDVersions.xl2010))
     End Sub
 
     Private Sub miOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miOpen.Click, tsiOpen.Click
@@ -564,6 +564,7 @@ Public Class frmMain
     ''' </summary>
     Public Sub AddToRecent(ByVal strFile As String)
         Dim opts As New Options.File.General
+        opts.Read()
         opts.RecentFiles.Write(strFile)
         opts.Write()
 
@@ -589,6 +590,7 @@ Public Class frmMain
         Else
             If MessageBox.Show(My.Resources.idsFileNotFound, My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 Dim opts As New Options.File.General
+                opts.Read()
                 opts.RecentFiles.Remove(filename)
                 opts.Write()
 
@@ -634,6 +636,7 @@ Public Class frmMain
                 If (System.IO.File.Exists(filename) = False) Then
                     If MessageBox.Show(My.Resources.idsFileNotFound, My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                         Dim opts As New Options.File.General
+                        opts.Read()
                         opts.RecentFiles.Remove(filename)
                         opts.Write()
 
@@ -671,6 +674,7 @@ Public Class frmMain
                 If (System.IO.File.Exists(filename) = False) Then
                     If MessageBox.Show(My.Resources.idsFileNotFound, My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                         Dim opts As New Options.File.General
+                        opts.Read()
                         opts.RecentFiles.Remove(filename)
                         opts.Write()
 
