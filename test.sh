@@ -1,18 +1,10 @@
 #!/usr/bin/env bash
-# Installs what this machine lacks, builds every project and runs every test project under
-# Xvfb with Mono. The last line reads "N passed, N failed".
+# Builds every project, installs what this machine lacks (stubs/setup.sh) and runs every test
+# project under Xvfb with Mono. The last line reads "N passed, N failed".
 set -euo pipefail
 cd "$(dirname "$0")"
-missing=()
-for pkg in mono-complete libgdiplus xvfb xauth; do
-  dpkg -s "$pkg" >/dev/null 2>&1 || missing+=("$pkg")
-done
-if [ ${#missing[@]} -gt 0 ]; then
-  SUDO=""; [ "$(id -u)" -ne 0 ] && SUDO="sudo"
-  $SUDO apt-get update -qq
-  DEBIAN_FRONTEND=noninteractive $SUDO apt-get install -y -qq "${missing[@]}" >/dev/null
-fi
 dotnet build OfficeUIEditor.sln -nologo -v q
+stubs/setup.sh
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472"
 export MONO_IOMAP=all
 passed=0; failed=0

@@ -96,7 +96,7 @@ Partial Class frmDocumentParent
         DockPaneStripToolWindowGradient1.InactiveTabGradient = TabGradient7
         DockPaneStripSkin1.ToolWindowGradient = DockPaneStripToolWindowGradient1
         DockPanelSkin1.DockPaneStripSkin = DockPaneStripSkin1
-        Me.dckFile.Skin = DockPanelSkin1
+        Me.dckFile.Theme = New DockPanelTheme.SkinTheme(DockPanelSkin1)
         Me.dckFile.TabIndex = 0
         '
         'frmDocumentParent

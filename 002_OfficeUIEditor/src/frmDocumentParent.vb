@@ -1527,7 +1527,7 @@ Public Class frmDocumentParent
                         Exit Sub
                     End If
 
-                    If Not Package.Images.FromPart.AddImage(fileName) Then
+                    If Not New PackageManager.Images(Package, _ActivePart).FromPart.AddImage(fileName) Then
                         Exit Sub
                     End If
 

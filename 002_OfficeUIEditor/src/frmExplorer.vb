@@ -785,6 +785,7 @@ Public Class frmExplorer
             ' disposes the form after the dialog closes.
             frmP.Text = String.Format(frmP.Text, IO.Path.GetFileName(Me._Package.FileName))
             frmP.ShowDialog(frmMain)
+            Me._IsModified()
         End Using
     End Sub
 

@@ -698,7 +698,7 @@ Partial Class frmMain
         DockPaneStripToolWindowGradient1.InactiveTabGradient = TabGradient4
         DockPaneStripSkin1.ToolWindowGradient = DockPaneStripToolWindowGradient1
         DockPanelSkin1.DockPaneStripSkin = DockPaneStripSkin1
-        Me.dckPanel.Skin = DockPanelSkin1
+        Me.dckPanel.Theme = New DockPanelTheme.SkinTheme(DockPanelSkin1)
         '
         'frmMain
         '

@@ -614,7 +614,9 @@ Public Class frmMain
     Private Sub miCheckForUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miCheckForUpdates.Click
         Dim Version As String = String.Format("{0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Build)
         Dim link As String = "http://www.ribbon-editor.example/index.php/RibbonEditor/Version/"
-        Process.Start(link & Version)
+        ' The default browser is started with the URL, as the jump list's links do: Mono opens no
+        ' URL handed to Process.Start alone.
+        Process.Start(CStr(Me._GetDefaultBrowser()), link & Version)
     End Sub
 
     Private Sub miAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miAbout.Click

@@ -18,7 +18,7 @@ Namespace Options
             If IO.File.Exists(ConfigFilePath) Then
                 Using sr As IO.StreamReader = New IO.StreamReader(ConfigFilePath)
                     Dim settings As String = sr.ReadToEnd
-                    GDRSolutions.Controls.RestoreFormPosition.GeometryFromString(settings, frm)
+                    RestoreFormPosition.GeometryFromString(settings, frm)
                 End Using
             End If
         End Sub
@@ -27,7 +27,7 @@ Namespace Options
         End Sub
 
         Public Sub Write(ByVal frm As OfficeUIEditor.frmMain)
-            Dim sGeometry As String = GDRSolutions.Controls.RestoreFormPosition.GeometryToString(frm)
+            Dim sGeometry As String = RestoreFormPosition.GeometryToString(frm)
             ' When no geometry string is produced, nothing is written and the previous file stays
             ' as it was.
             If sGeometry Is Nothing Then Exit Sub
