@@ -15,7 +15,7 @@ for proj in $(dotnet sln OfficeUIEditor.sln list | grep "^tests/" | tr "\\" /); 
   # found where My.Application.Info.DirectoryPath points.
   cp "$runner"/* "$out"/
   set +e
-  (cd "$out" && xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$name.dll" -noshadow -parallel none -nologo) | tee "/tmp/$name.log"
+  (cd "$out" && timeout 1800 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$name.dll" -noshadow -parallel none -nologo) | tee "/tmp/$name.log"
   set -e
   line=$(grep -E "Total: [0-9]+" "/tmp/$name.log" | tail -1)
   total=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/')

@@ -46,11 +46,11 @@ Namespace Taskbar
         End Sub
 
         ''' <summary>
-        ''' Writes jumplist.txt in the entry assembly's folder, replacing the last one: a
+        ''' Writes jumplist.txt in the program's folder, replacing the last one: a
         ''' "[category]" line per category, then one "title|path|arguments" line per link.
         ''' </summary>
         Public Sub Refresh()
-            Dim path As String = IO.Path.Combine(IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly().Location), "jumplist.txt")
+            Dim path As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "jumplist.txt")
             Using sw As New IO.StreamWriter(path, False)
                 For Each category As JumpListCustomCategory In _Categories
                     sw.WriteLine("[" & category.Name & "]")

@@ -3,19 +3,6 @@
 ''' </summary>
 Public Class FormTests
 
-    ''' <summary>
-    ''' Closes every message box the code under test shows, from inside its modal loop.
-    ''' </summary>
-    Private Shared Sub CloseMessageBoxes()
-        Dim t As New Timer() With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If f.GetType().Name = "MessageBoxForm" Then f.Close()
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub J15_Validate_ListsErrorsInTheErrorsWindowBelowTheEditor()
         Dim file As String = DocumentTests.NewFile("docm")
@@ -26,18 +13,19 @@ Public Class FormTests
             doc.Save()
         End Using
         Dim main As frmMain = OfficeUIEditor.My.MyProject.Forms.frmMain
-        CloseMessageBoxes()
         Dim wnd As New frmDocumentParent(file)
         wnd.Show(main.dckPanel)
         For run As Integer = 1 To 2
             ' The second run follows a reopening of the part, which closes the errors window.
             wnd.OpenPart(XMLParts.RibbonX12, False)
+            UI.Answer(UI.Click("OK"))
             Assert.False(wnd.ValidateXML(False))
             Assert.Equal(WeifenLuo.WinFormsUI.Docking.DockState.DockBottom, wnd.ValidationWindow.DockState)
             Dim item As ListViewItem = wnd.ValidationWindow.ListView1.Items.Cast(Of ListViewItem)().Single()
             Assert.Equal(0, item.ImageIndex)
             Assert.Equal(New String() {"RibbonX12", "2"}, {item.SubItems(1).Text, item.SubItems(2).Text})
         Next
+        wnd.Close()
     End Sub
 
     <Fact>
