@@ -1,12 +1,13 @@
 #!/usr/bin/env bash
-# Prepares this machine for the editor and its stand-ins: installs what it lacks, starts CUPS
-# with a PDF printer (cups-pdf writes to ~/PDF) as the default printer, and registers the
-# browser stand-in as Mono's HKEY_CLASSES_ROOT\HTTP\shell\open\command. Run after the build.
+# Prepares this machine for the editor and its stand-ins: installs what it lacks (poppler-utils
+# lets the tests read printed PDFs), starts CUPS with a PDF printer (cups-pdf writes to ~/PDF)
+# as the default printer, and registers the browser stand-in as Mono's
+# HKEY_CLASSES_ROOT\HTTP\shell\open\command. Run after the build.
 set -euo pipefail
 root="$(cd "$(dirname "$0")/.." && pwd)"
 SUDO=""; [ "$(id -u)" -ne 0 ] && SUDO="sudo"
 missing=()
-for pkg in mono-complete libgdiplus xvfb xauth cups cups-pdf cups-client; do
+for pkg in mono-complete libgdiplus xvfb xauth cups cups-pdf cups-client poppler-utils; do
   dpkg -s "$pkg" >/dev/null 2>&1 || missing+=("$pkg")
 done
 if [ ${#missing[@]} -gt 0 ]; then

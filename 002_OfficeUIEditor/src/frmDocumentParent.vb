@@ -587,12 +587,13 @@ Public Class frmDocumentParent
                 Dim Range As ScintillaNet.Range
 
                 ' Other parse errors are located by the first quoted word in the message, with its
-                ' apostrophes removed, searched for in the editor text.
+                ' apostrophes removed, searched for in the editor text. Without such a word (e.g.
+                ' "Unexpected end of file has occurred.") or a match, the parser's line is used.
                 strRegEx = Me._ValidationImageRegEx(xmlErr.Message, True)
 
-                Range = _EditorWindow.Scintilla1.FindReplace.Find(strRegEx.Replace("'", ""))
+                If strRegEx IsNot Nothing Then Range = _EditorWindow.Scintilla1.FindReplace.Find(strRegEx.Replace("'", ""))
 
-                vldErrors.errorLine = Range.EndingLine.VisibleLineNumber + 1
+                vldErrors.errorLine = If(Range Is Nothing, xmlErr.LineNumber, Range.EndingLine.VisibleLineNumber + 1)
                 vldErrors.errorMsg = My.Resources.idsInvalidXmL
                 vldErrors.errorFix = xmlErr.Message
             End If
@@ -614,6 +615,9 @@ Public Class frmDocumentParent
             _hasXmlError = True
         End If
 
+        ' Resume events - update occurred.
+        _EditorWindow.Scintilla1.ResumeLayout()
+
         'Display validation message.
         If _hasXmlError Then
             ' The count covers namespace, parse, schema and image rows together.
@@ -625,9 +629,6 @@ Public Class frmDocumentParent
                 MessageBox.Show(Me, My.Resources.idsValidXml, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         End If
-
-        ' Resume events - update occurred.
-        _EditorWindow.Scintilla1.ResumeLayout()
 
         Return True
     End Function
@@ -803,10 +804,10 @@ Public Class frmDocumentParent
         Dim strMessage As String = Nothing
         Dim strFixes As String = Nothing
         Dim editor As ScintillaNet.Scintilla = _EditorWindow.Scintilla1
-        ' Only quoted runs of letters match, so a quoted name holding digits, colons or nothing is
-        ' not picked up here. With two or more matches the second is used; in "'a' ... 'b'" that
-        ' is 'b'.
-        Dim matchCollection As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(e.Message, "(\'[A-Za-z]+')")
+        ' Quoted names of letters, digits and underscores match (e.g. 'b1' in "'b1' is already used
+        ' as an ID."); a name holding colons is not picked up, and with no match no row is added.
+        ' With two or more matches the second is used; in "'a' ... 'b'" that is 'b'.
+        Dim matchCollection As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(e.Message, "(\'[A-Za-z0-9_]+')")
         Dim match As System.Text.RegularExpressions.Match
         Dim range As ScintillaNet.Range
         Dim text As String
@@ -817,7 +818,7 @@ Public Class frmDocumentParent
         If matchCollection.Count > 1 Then
             match = matchCollection(1)
         Else
-            match = matchCollection(0)
+            match = If(matchCollection.Count = 1, matchCollection(0), System.Text.RegularExpressions.Match.Empty)
         End If
 
         ' The inner message can name an empty value as ''. When it holds at least two of them, the

@@ -213,9 +213,8 @@ Public Class frmEditor
         With Scintilla1.Styles("HTML.DOUBLESTRING")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).BackColor
-            ' Only the size comes from the options, and the font name stays the style's current
-            ' one. CSng is needed because Font takes a Single size.
-            .Font = New Font(.FontName, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontSize))
+            ' CSng is needed because Font takes a Single size.
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontUnderline
@@ -225,7 +224,7 @@ Public Class frmEditor
         With Scintilla1.Styles("HTML.SINGLESTRING")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).BackColor
-            .Font = New Font(.FontName, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontSize))
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Strings).FontUnderline
@@ -233,7 +232,7 @@ Public Class frmEditor
         With Scintilla1.Styles("HTML.COMMENT")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).BackColor
-            .Font = New Font(.FontName, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).FontSize))
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Comments).FontUnderline
@@ -241,7 +240,7 @@ Public Class frmEditor
         With Scintilla1.Styles("HTML.TAG")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).BackColor
-            .Font = New Font(.FontName, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontSize))
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontUnderline
@@ -249,16 +248,15 @@ Public Class frmEditor
         With Scintilla1.Styles("HTML.TAGUNKNOWN")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).BackColor
-            .Font = New Font(.FontName, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontSize))
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Tags).FontUnderline
         End With
-        ' No Font is assigned to attribute styles, so their font size is not taken from the
-        ' options.
         With Scintilla1.Styles("HTML.ATTRIBUTE")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).BackColor
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontUnderline
@@ -266,6 +264,7 @@ Public Class frmEditor
         With Scintilla1.Styles("HTML.ATTRIBUTEUNKNOWN")
             .ForeColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).ForeColor
             .BackColor = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).BackColor
+            .Font = New Font(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontFamily, CSng(_Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontSize))
             .Bold = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontBold
             .Italic = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontItalic
             .Underline = _Styler.GetStyle(Options.File.Styler.SyntaxElements.Attributes).FontUnderline
@@ -633,9 +632,9 @@ Public Class frmEditor
         dlgs.SelectedFilter = CType(itm.Tag, Images.ImageContainer).Extension
         Dim k As SaveFileDialog = dlgs.SaveDialog
         If k.ShowDialog(frmMain) = Windows.Forms.DialogResult.OK Then
-            ' The part name is the row text plus the extension, e.g. "logo" and "png" give
-            ' "logo.png".
-            m_Part.ExportImage(itm.Text & "." & CType(itm.Tag, Images.ImageContainer).Extension, k.FileName)
+            ' The export finds the image by its file name in the package, which the row text (its
+            ' ID) need not match, e.g. after a rename.
+            m_Part.ExportImage(Path.GetFileName(CType(itm.Tag, Images.ImageContainer).FullPath), k.FileName)
         End If
         k = Nothing
         itm = Nothing

@@ -329,7 +329,7 @@ Public Class frmExplorer
 
         If dialog.ShowDialog(frmMain) = DialogResult.OK Then
             If Me._InsertImages(dialog.FileNames) Then
-                Me._IsModified()
+                Me._IsModified(True)
                 Me.LoadExplorer()
                 Me._ParentForm.LoadImages()
             End If
@@ -393,7 +393,7 @@ Public Class frmExplorer
 
                     Me._IsModified(True)
                     Me.LoadExplorer()
-                    Me._ParentForm.LoadImages(XMLParts.RibbonX12)
+                    Me._ParentForm.LoadImages()
 
                 End If
         End Select
@@ -426,10 +426,10 @@ Public Class frmExplorer
                 If pNodeTitle = "Imported Images" OrElse pNodeTitle = "Media Images" Then
                     Me._ExportImage(CType(selectedNode.Tag, ImageContainer).RelationshipID, CType(selectedNode.Tag, ImageContainer).Extension, CType(selectedNode.Tag, ImageContainer).ImageType)
                 Else
-                    ' For images under a RibbonX folder, the extension is appended to the
-                    ' relationship ID for the suggested file name: an ID of icon1 with extension
-                    ' png is offered as icon1.png. Imported and media IDs are passed as they are.
-                    Me._ExportImage(CType(selectedNode.Tag, ImageContainer).RelationshipID & "." & CType(selectedNode.Tag, ImageContainer).Extension, CType(selectedNode.Tag, ImageContainer).Extension, CType(selectedNode.Tag, ImageContainer).ImageType)
+                    ' For images under a RibbonX folder the relationship ID need not match the
+                    ' image's file name (after a rename it never does), so the file name in the
+                    ' package is passed: the export finds the image by it.
+                    Me._ExportImage(IO.Path.GetFileName(CType(selectedNode.Tag, ImageContainer).FullPath), CType(selectedNode.Tag, ImageContainer).Extension, CType(selectedNode.Tag, ImageContainer).ImageType)
                 End If
         End Select
     End Sub
@@ -769,7 +769,7 @@ Public Class frmExplorer
                         Me._IsModified(True)
                         Me.LoadExplorer()
 
-                        Me._ParentForm.LoadImages(XMLParts.RibbonX12)
+                        Me._ParentForm.LoadImages()
                     End If
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
@@ -978,7 +978,7 @@ Public Class frmExplorer
 
                                 Me._IsModified(True)
                                 Me.LoadExplorer()
-                                Me._ParentForm.LoadImages(XMLParts.RibbonX12)
+                                Me._ParentForm.LoadImages()
                             End If
                     End Select
             End Select

@@ -295,6 +295,12 @@ Public Class frmMain
     End Sub
 
     Private Sub miExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miExit.Click
+        ' The documents are closed first, so each changed one asks to be saved before the main
+        ' window goes (Mono disposes them with it); Cancel keeps the program open.
+        For Each doc As frmDocumentParent In Me.dckPanel.Documents.OfType(Of frmDocumentParent)().ToArray()
+            doc.Close()
+            If Not doc.IsDisposed Then Exit Sub
+        Next
         Try
             ' Application.Exit still raises FormClosing, so the settings and the jump list are
             ' written as on a normal close.
@@ -602,8 +608,10 @@ Public Class frmMain
 #End Region
 
     Private Sub miOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miOptions.Click
-        ' This uses the default instance of the form, so its state carries over between openings.
-        frmOptions.ShowDialog(Me)
+        ' A new form each time: its Load reads the options into fresh objects and controls.
+        Using frm As New frmOptions
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub miReportBug_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -1,5 +1,5 @@
-' Stands in for the web browser that Help > Check for Updates opens through Process.Start(url):
-' it only appends the URL it is handed, one line per call, to urls.txt beside Browser.exe.
+' Stands in for the web browser that Help > Check for Updates starts with the version URL: it
+' only appends the URL it is handed, one line per call, to urls.txt beside Browser.exe.
 Module Program
 
     Sub Main(ByVal args() As String)

@@ -136,15 +136,33 @@ Public Class SkinTheme
         ''' <summary>
         ''' Under Mono DockPanelSuite tracks no window focus, so a clicked tab would show its content
         ''' while DockPanel.ActiveDocument stayed on the old one. Resuming the panel's layout makes it
-        ''' read the active document again from the panes.
+        ''' read the active document again from the panes. A middle click closes the tab, which can
+        ''' take the pane and this strip away; under Mono a window gone while a button is down leaves
+        ''' later clicks reaching no menu, so that close waits for the button's release.
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If e.Button = MouseButtons.Middle Then Exit Sub
             DockPane.DockPanel.SuspendLayout(True)
             MyBase.OnMouseDown(e)
             DockPane.DockPanel.ResumeLayout(True, True)
         End Sub
 
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If e.Button = MouseButtons.Middle Then BeginInvoke(New Action(Of MouseEventArgs)(AddressOf _CloseTab), e)
+        End Sub
+
+        Private Sub _CloseTab(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        ''' <summary>
+        ''' A content shown in the pane (e.g. a document opened) becomes its active one; as after a
+        ''' tab click, the panel then reads the active document again.
+        ''' </summary>
         Protected Overrides Sub OnRefreshChanges()
+            DockPane.DockPanel.SuspendLayout(True)
+            DockPane.DockPanel.ResumeLayout(True, True)
             Invalidate()
         End Sub
 

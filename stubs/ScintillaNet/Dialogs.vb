@@ -193,7 +193,7 @@ Public Class GoToActions
     End Sub
 End Class
 
-''' <summary>Prints the text in the default style's font (unzoomed), page by page.</summary>
+''' <summary>Prints the text in the default style's font (unzoomed), page by page, wrapping long lines.</summary>
 Public Class PrintingActions
     Private ReadOnly _owner As Scintilla
 
@@ -216,17 +216,23 @@ Public Class PrintingActions
 
     Private Function CreateDocument() As System.Drawing.Printing.PrintDocument
         Dim doc As New System.Drawing.Printing.PrintDocument With {.DocumentName = If(_owner.FindForm()?.Text, _owner.Name)}
-        Dim line As Integer = 0
+        Dim line As Integer = 0, rest As String = Nothing
         AddHandler doc.BeginPrint, Sub() line = 0
         AddHandler doc.PrintPage,
             Sub(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
                 Using font As Font = _owner.Styles("DEFAULT").Font
                     Dim y As Single = e.MarginBounds.Top, h As Single = font.GetHeight(e.Graphics)
-                    e.Graphics.SetClip(e.MarginBounds)
+                    ' Mono's printer takes the page's hundredths of an inch for points; previews are right.
+                    If Not CType(sender, System.Drawing.Printing.PrintDocument).PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
+                    ' Each printed row takes what fits of the line's rest (Mono prints nothing drawn into a layout rectangle).
                     While line < _owner.LineCount AndAlso y + h <= e.MarginBounds.Bottom
-                        e.Graphics.DrawString(_owner.Lines(line).Text.Replace(vbTab, "    "), font, Brushes.Black, e.MarginBounds.Left, y)
+                        If rest Is Nothing Then rest = _owner.Lines(line).Text.Replace(vbTab, "    ")
+                        Dim n As Integer = rest.Length
+                        While n > 1 AndAlso e.Graphics.MeasureString(rest.Substring(0, n), font).Width > e.MarginBounds.Width : n -= 1 : End While
+                        e.Graphics.DrawString(rest.Substring(0, n), font, Brushes.Black, e.MarginBounds.Left, y)
                         y += h
-                        line += 1
+                        rest = rest.Substring(n)
+                        If rest = "" Then rest = Nothing : line += 1
                     End While
                 End Using
                 e.HasMorePages = line < _owner.LineCount

@@ -73,6 +73,8 @@ Public Class Scintilla
         Controls.Add(SearchBar)
         Controls.Add(PopupList)
         AddHandler Box.TextChanged, AddressOf OnBoxTextChanged
+        ' Mono drops formatting given to a box before it has a handle (e.g. on a hidden tab page).
+        AddHandler Box.HandleCreated, Sub() RestyleLater()
         AddHandler Box.VScroll, Sub() Strip.Invalidate()
         AddHandler Box.Resize, Sub() Strip.Invalidate()
         AddHandler Box.MouseDown, Sub() PopupList.Visible = False
@@ -675,11 +677,6 @@ Public Class Scintilla
         Box.Focus()
     End Sub
 
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        Restyle()
-    End Sub
-
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
     End Sub
 
@@ -712,6 +709,13 @@ Friend Class EditBox
         _owner.Typed = e.KeyChar
         MyBase.OnKeyPress(e)
     End Sub
+
+    ''' <summary>Mono's box counts each line end in the selection twice; the selected text's length is right.</summary>
+    Public Shadows ReadOnly Property SelectionLength As Integer
+        Get
+            Return SelectedText.Length
+        End Get
+    End Property
 End Class
 
 ''' <summary>The painted strip holding margins 0 (line numbers), 1 (markers) and 2 (folding).</summary>

@@ -5,7 +5,7 @@
 Public Class DocumentTests
 
     Friend Const RibbonX12Type As String = "http://schemas.microsoft.com/office/2006/relationships/ui/extensibility"
-    Private Const ImageType As String = "http://schemas.openxmlformats.org/officeDocument/2006/relationships/image"
+    Friend Const ImageType As String = "http://schemas.openxmlformats.org/officeDocument/2006/relationships/image"
     Private Const Ribbon As String = "<customUI xmlns=""http://schemas.microsoft.com/office/2009/07/customui""/>"
 
     ''' <summary>

@@ -6,6 +6,8 @@ Public Class MainWindowTests
     <Fact>
     Public Sub J6_Start_ShowsTheMainWindowWithTheToolboxDockedAndTheRecentFilesMenu()
         Dim recent As String = DocumentTests.NewFile("docx")
+        ' A main window shown by an earlier test is closed, so that this start makes a new one.
+        OfficeUIEditor.My.MyProject.Forms.frmMain.Close()
         Dim opts As New Options.File.General
         opts.Read()
         opts.RecentFiles.Write(recent)
@@ -25,17 +27,32 @@ Public Class MainWindowTests
         Assert.Equal("True|DockLeft|" & recent & "|&About Office UI Editor", seen)
     End Sub
 
-    <Fact>
-    Public Sub J7_NewWord2010File_IsGeneratedAndOpenedInADocumentWindow()
+    <Theory>
+    <InlineData("miExcel2007File", "xlsx", "Excel 2007")>
+    <InlineData("miExcel2010File", "xlsm", "Excel 2010")>
+    <InlineData("miPowerPoint2007File", "pptx", "PowerPoint 2007")>
+    <InlineData("miPowerPoint2010File", "pptm", "PowerPoint 2010")>
+    <InlineData("miWord2007File", "docx", "Word 2007")>
+    <InlineData("miWord2010File", "docm", "Word 2010")>
+    Public Sub J7_NewFile_CreateDialog_FileGeneratedAndOpenedInADocumentWindow(item As String, ext As String, kind As String)
         Dim main As frmMain = UI.MainForm()
-        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".docx")
-        UI.Answer(UI.FileName(file))
-        main.miWord2010File.PerformClick()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & ext)
+        Dim title As String = Nothing
+        UI.Answer(Sub(f)
+                      title = f.Text
+                      UI.FileName(file)(f)
+                  End Sub)
+        CType(GetType(frmMain).GetProperty(item, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(main), ToolStripItem).PerformClick()
         UI.Pump()
+        Assert.Equal("Create a Microsoft " & kind & " File", title)
         Dim wnd As frmDocumentParent = CType(main.dckPanel.ActiveDocument, frmDocumentParent)
         Assert.Equal(file, wnd.Package.FileName)
         Assert.Equal(Path.GetFileName(file), wnd.Explorer.tvOutline.Nodes(0).Text)
+        Assert.Equal("CustomUI Parts", wnd.Explorer.tvOutline.Nodes(0).Nodes(0).Text)
         wnd.Close()
+        Using pkg As Package = Package.Open(file, FileMode.Open, FileAccess.Read)
+            Assert.Single(pkg.GetRelationshipsByType("http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"))
+        End Using
     End Sub
 
 End Class

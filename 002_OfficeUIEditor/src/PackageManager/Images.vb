@@ -640,12 +640,12 @@ Namespace PackageManager
 
                         ' Now update at package level as there 
                         ' may be duplicate references
-                        m_Doc.Package.CreateRelationship(relMediaID.TargetUri, _
-                          relMediaID.TargetMode, _
-                          relMediaID.RelationshipType, NewName)
-                        ' A package-level relationship named NewName is added here even when none
-                        ' named CurrentName existed at that level.
-                        m_Doc.Package.DeleteRelationship(CurrentName)
+                        If m_Doc.Package.RelationshipExists(CurrentName) Then
+                            m_Doc.Package.CreateRelationship(relMediaID.TargetUri, _
+                              relMediaID.TargetMode, _
+                              relMediaID.RelationshipType, NewName)
+                            m_Doc.Package.DeleteRelationship(CurrentName)
+                        End If
                         Return True
                     End If
                 Next customUIPart

@@ -63,10 +63,11 @@ Namespace Options.File
             End Sub
 
             ''' <summary>
-            ''' Changes the list in memory only; duplicates are not checked and nothing is saved
-            ''' until General.Write runs.
+            ''' Changes the list in memory only; a file already listed moves to the end, and nothing
+            ''' is saved until General.Write runs.
             ''' </summary>
             Public Sub Write(ByVal strFile As String)
+                _RecentFilesList.Remove(strFile)
                 _RecentFilesList.Add(strFile)
 
             End Sub
@@ -166,8 +167,7 @@ Namespace Options.File
                                 Do While reader.MoveToNextAttribute()
                                     Select Case reader.Name
                                         Case "filesAllowed"
-                                            ' Kept as read; nothing here trims the recent list to
-                                            ' this count.
+                                            ' Write keeps this many of the newest recent files.
                                             _RecentFilesAllowed = CInt(reader.Value)
 
                                     End Select
@@ -205,6 +205,10 @@ Namespace Options.File
             writer.WriteAttributeString("filesAllowed", CStr(_RecentFilesAllowed))
             writer.WriteEndElement()
             writer.WriteStartElement("RecentFilesList")
+            ' Only the newest RecentFilesAllowed files are kept, the oldest going first.
+            While RecentFiles.RecentFilesList.Count > _RecentFilesAllowed
+                RecentFiles.RecentFilesList.RemoveAt(0)
+            End While
             ' An empty list still writes an empty RecentFilesList element.
             If RecentFiles.RecentFilesList.Count > 0 Then
                 For Each strFile As String In RecentFiles.RecentFilesList
