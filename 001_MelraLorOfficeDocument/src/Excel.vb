@@ -205,23 +205,12 @@ Public Class Excel
     Public Function SaveAs(ByVal pkg As Package, ByVal NewName As String) As Boolean
         Try
             Dim u As New Uri("/xl/workbook.xml", UriKind.Relative)
-            Dim part As PackagePart = pkg.GetPart(u)
-            Dim xml As String
-            Using sr As New StreamReader(part.GetStream(FileMode.Open, FileAccess.Read))
-                xml = sr.ReadToEnd()
+            Dim xmlDoc As New XmlDocument
+            Using s As Stream = pkg.GetPart(u).GetStream(FileMode.Open, FileAccess.Read)
+                xmlDoc.Load(s)
             End Using
-            ' A part's content type cannot be changed, so the part is deleted and created again.
-            ' DeletePart also drops its relationships: they are re-created with their ids. Mono keeps
-            ' the relationship part, unusable, unless it is deleted first.
-            Dim rels As New List(Of PackageRelationship)(part.GetRelationships())
-            pkg.DeletePart(PackUriHelper.GetRelationshipPartUri(u))
-            pkg.DeletePart(u)
             _StoreContentType(Path.GetExtension(NewName).Replace(".", ""))
-            part = _WritePart(pkg, u, m_WorkbookContentType, xml)
-            For Each r As PackageRelationship In rels
-                part.CreateRelationship(r.TargetUri, r.TargetMode, r.RelationshipType, r.Id)
-            Next
-            pkg.Flush()
+            MainPart.Retype(pkg, u, m_WorkbookContentType, xmlDoc)
             Return True
         Catch ex As Exception
             Return False

@@ -399,22 +399,10 @@ Public Class PowerPoint
         Try
             Dim u As New Uri("/ppt/presentation.xml", UriKind.Relative)
             Dim xmlDoc As XmlDocument = _ReadWorkbookContent(pkg)
-            ' A part's content type cannot be changed, so the part is deleted and created again.
-            ' DeletePart also drops its relationships (slides, master, theme): they are re-created
-            ' with their ids, which presentation.xml refers to. Mono keeps the relationship part,
-            ' unusable, unless it is deleted first.
-            Dim rels As New List(Of PackageRelationship)(pkg.GetPart(u).GetRelationships())
-            pkg.DeletePart(PackUriHelper.GetRelationshipPartUri(u))
-            pkg.DeletePart(u)
             _StoreContentType(Path.GetExtension(NewName).Replace(".", ""))
-            Dim part As PackagePart = pkg.CreatePart(u, m_PPTContentType)
-            For Each r As PackageRelationship In rels
-                part.CreateRelationship(r.TargetUri, r.TargetMode, r.RelationshipType, r.Id)
-            Next
-            Using s As Stream = part.GetStream(FileMode.Create, FileAccess.Write)
-                xmlDoc.Save(s)
-            End Using
-            pkg.Flush()
+            ' The slides, master and theme keep their relationship ids, which presentation.xml
+            ' refers to.
+            MainPart.Retype(pkg, u, m_PPTContentType, xmlDoc)
             Return True
         Catch ex As Exception
             Return False

@@ -429,34 +429,16 @@ Public Class Word
             ' content. If the package has no /word/document.xml, GetPart throws and the method
             ' returns False.
             Dim xmlDoc As XmlDocument = _ReadWorkbookContent(pkg)
-            ' DeletePart also drops the part's relationships (Mono keeps their part, unusable, unless
-            ' it is deleted first), so they are kept here and re-created on the new part.
-            Dim rels As PackageRelationship() = pkg.GetPart(u).GetRelationships().ToArray()
-            Dim partWorkbook As PackagePart
-            Dim sw As StreamWriter
-
-            ' A part's content type cannot be changed in place, so switching format means deleting
-            ' document.xml and creating it again under the same URI with the new type.
-            If (pkg.PartExists(u)) Then
-                pkg.DeletePart(PackUriHelper.GetRelationshipPartUri(u))
-                pkg.DeletePart(u)
-            End If
 
             ' NewName is used here only for its extension, which selects the main content type of
             ' the recreated part.
             _StoreContentType(Path.GetExtension(m_FullPath).Replace(".", ""))
 
-            partWorkbook = pkg.CreatePart(u, m_DocumentContentType)
-            For Each r As PackageRelationship In rels
-                partWorkbook.CreateRelationship(r.TargetUri, r.TargetMode, r.RelationshipType, r.Id)
-            Next
-            sw = New StreamWriter(partWorkbook.GetStream(FileMode.Create, FileAccess.Write))
-
-            xmlDoc.Save(sw)
-            sw.Close()
-            ' The package is flushed but not closed; it belongs to the caller, who must still
-            ' close it to finish writing.
-            pkg.Flush()
+            ' A part's content type cannot be changed in place, so switching format means deleting
+            ' document.xml and creating it again under the same URI with the new type, with its
+            ' relationships. The package is flushed but not closed; it belongs to the caller, who
+            ' must still close it to finish writing.
+            MainPart.Retype(pkg, u, m_DocumentContentType, xmlDoc)
 
             u = Nothing
             old = Nothing
