@@ -14,8 +14,7 @@ Public Class ToolboxTests
         End Using
         Dim main As frmMain = UI.MainForm()
         If main.ToolboxWindow Is Nothing Then main.miViewToolbox.PerformClick()
-        Dim wnd As New frmDocumentParent(file)
-        wnd.Show(main.dckPanel)
+        Dim wnd As frmDocumentParent = ExplorerTests.Open(file)
         wnd.OpenPart(part, False)
         Return wnd
     End Function
@@ -29,9 +28,8 @@ Public Class ToolboxTests
         Dim row As Integer = tb.Groups.TakeWhile(Function(g) g.Caption <> group).Sum(Function(g) g.Items.Count + 1) + 1
         row += tb.Groups.First(Function(g) g.Caption = group).Items.FindIndex(Function(i) i.Text = item)
         Dim args As New MouseEventArgs(MouseButtons.Left, 2, 20, row * height + height \ 2 + tb.AutoScrollPosition.Y, 0)
-        For Each name As String In {"OnMouseDown", "OnMouseDoubleClick"}
-            GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tb, {args})
-        Next
+        ExplorerTests.Raise(tb, "OnMouseDown", args)
+        ExplorerTests.Raise(tb, "OnMouseDoubleClick", args)
     End Sub
 
     <Fact>
