@@ -678,19 +678,23 @@ Public Class frmEditor
         If e.CancelEdit Then Exit Sub
         ' Label is Nothing when the user ends the edit without changing the text.
         If e.Label Is Nothing Then Exit Sub
-        If e.Label.Length = 0 Then Exit Sub
+        ' Mono's ListView hands the label over with the line end that Enter leaves.
+        Dim label As String = e.Label.TrimEnd(ControlChars.Cr, ControlChars.Lf)
+        If label.Length = 0 Then Exit Sub
         '
         Dim f As frmDocumentParent = CType(Me.ParentForm, frmDocumentParent)
         If Not f.Package Is Nothing Then
             ' Renames are attempted only when a package is loaded and writable.
             If Not f.Package.IsReadOnly Then
-                ' During AfterLabelEdit the item still holds its old text. The new name is only in
-                ' e.Label and is applied after this handler unless the edit is cancelled.
+                ' During AfterLabelEdit the item still holds its old text. The handler gives it the
+                ' typed text and cancels the edit, so that the label as handed over is not applied.
                 Dim lvt As ListViewItem = TryCast(sender, ListView).Items(e.Item)
-                If lvt.Text = e.Label Then Exit Sub
+                If lvt.Text = label Then e.CancelEdit = True : Exit Sub
                 '
                 Try
-                    If m_Doc.Images.FromDocument.RenameImage(lvt.Text, e.Label) Then
+                    If m_Doc.Images.FromDocument.RenameImage(lvt.Text, label) Then
+                        e.CancelEdit = True
+                        lvt.Text = label
                         _IsModified(True)
                         Me.InitializeSettings()
                         Me.InitializeAutoComplete()

@@ -67,10 +67,8 @@ Public Class ImageTests
         Assert.Equal("blue green", ExplorerTests.Items(wnd))
 
         Dim blue As ListViewItem = ed.ListView1.Items(0)
-        Dim edit As New LabelEditEventArgs(0, "azure")
-        ExplorerTests.Raise(ed.ListView1, "OnAfterLabelEdit", edit)
-        Assert.False(edit.CancelEdit)
-        blue.Text = "azure"
+        ExplorerTests.Raise(ed.ListView1, "OnAfterLabelEdit", New LabelEditEventArgs(0, "azure"))
+        Assert.Equal("azure", blue.Text)
         Assert.Contains("RibbonX14(azure green))", ExplorerTests.Tree(wnd))
         blue.Selected = True
         blue.Focused = True
@@ -102,5 +100,36 @@ Public Class ImageTests
             Assert.Equal("green pink red", String.Join(" ", doc.GetPart(Part.CustomUIParts.RibbonX14).GetImages().Select(Function(i) i.RelationshipID).OrderBy(Function(i) i)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub J18_RenameInImagesTab_EnterLeavesNoLineEndInTheId()
+        Dim file As String = ExplorerTests.OfficeFile()
+        Dim wnd As frmDocumentParent = ExplorerTests.Open(file)
+        wnd.OpenPart(XMLParts.RibbonX12)
+        Dim ed As frmEditor = wnd.EditorWindow
+        ed.TabControl1.SelectedTab = ed.tpImages
+        UI.Pump()
+        Dim smile As ListViewItem = ed.ListView1.Items(0)
+        smile.Selected = True
+        smile.Focused = True
+        ed.cmiEditImageID.PerformClick()
+        ' Mono's edit box hands over the typed name with the line end that Enter leaves.
+        Dim items As Object = Field(ed.ListView1, "item_control")
+        Dim box As TextBox = CType(Field(items, "edit_text_box"), TextBox)
+        box.Text = "brand2" & vbLf
+        ExplorerTests.Key(box, Keys.Enter)
+        Assert.Equal("brand2", smile.Text)
+        wnd.Editor.Text = Ribbon.Replace("/>", "><ribbon><tabs><tab id=""t1"" label=""T""><group id=""g1"" label=""G""><button id=""b1"" image=""brand2""/></group></tab></tabs></ribbon></customUI>")
+        Assert.True(wnd.ValidateXML(False))
+        Assert.True(wnd.Save())
+        wnd.Close()
+        Using doc As New Document(file)
+            Assert.Equal("brand2", doc.GetPart(Part.CustomUIParts.RibbonX12).GetImages().Single().RelationshipID)
+        End Using
+    End Sub
+
+    Private Shared Function Field(o As Object, name As String) As Object
+        Return o.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(o)
+    End Function
 
 End Class
