@@ -191,6 +191,23 @@ Public Class ExplorerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub J11_RemovePartWithImages_AddItAgain()
+        Dim file As String = OfficeFile()
+        Dim wnd As frmDocumentParent = Open(file)
+        Dim ex As frmExplorer = wnd.Explorer
+        UI.Answer(UI.Click("Yes"))
+        Menu(wnd, ex.cmiRemoveCustomUI, "CustomUI Parts", "RibbonX12")
+        Menu(wnd, ex.cmiAdd2007CustomUI)
+        Assert.StartsWith("CustomUI Parts(RibbonX12) CustomUI Images() ", Tree(wnd))
+        Assert.True(wnd.Save())
+        wnd.Close()
+        Using pkg As Package = Package.Open(file, FileMode.Open, FileAccess.Read)
+            Assert.True(pkg.PartExists(New Uri("/customUI/customUI.xml", UriKind.Relative)))
+            Assert.False(pkg.PartExists(New Uri("/customUI/_rels/customUI.xml.rels", UriKind.Relative)))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The ids listed on the editor's Images tab, sorted.
     ''' </summary>

@@ -92,9 +92,12 @@ Namespace PackageManager
         ''' <remarks>Not intended to be used directly as methods within the 
         ''' document class automate this process.</remarks>
         Public Sub Remove()
-            ' The relationship goes first and then the part. The stored id must belong to a
+            ' The relationship goes first, then the part's own relationship part (Mono's
+            ' DeletePart leaves it behind), then the part. The stored id must belong to a
             ' package-level relationship, not one on another part.
             m_part.Package.DeleteRelationship(m_relationshipID)
+            Dim rels As Uri = PackUriHelper.GetRelationshipPartUri(m_part.Uri)
+            If m_part.Package.PartExists(rels) Then m_part.Package.DeletePart(rels)
             m_part.Package.DeletePart(m_part.Uri)
         End Sub
 
