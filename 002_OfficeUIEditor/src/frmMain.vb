@@ -443,8 +443,10 @@ Public Class frmMain
 
     Private Sub miFullScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miFullScreen.Click
         ' Only a Normal window goes full screen. From any other state, including Maximized or
-        ' Minimized, the window is restored with its border and menu.
-        If Me.WindowState = FormWindowState.Normal Then
+        ' Minimized, the window is restored with its border and menu. Mono reads no Maximized
+        ' state, so a full screen window is also told by its missing border.
+        If Me.WindowState = FormWindowState.Normal AndAlso Me.FormBorderStyle <> System.Windows.Forms.FormBorderStyle.None Then
+            _NormalBounds = Me.Bounds
             Me.WindowState = FormWindowState.Maximized
             Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
             Me.msAppBar.Visible = False
@@ -452,8 +454,17 @@ Public Class frmMain
             Me.WindowState = FormWindowState.Normal
             Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable
             Me.msAppBar.Visible = True
+            ' Nor does Mono ask the window manager to restore the window: it is shown anew at the
+            ' size it had before full screen.
+            If Not _NormalBounds.IsEmpty AndAlso Me.Bounds <> _NormalBounds Then
+                Me.Hide()
+                Me.Bounds = _NormalBounds
+                Me.Show()
+            End If
+            _NormalBounds = Rectangle.Empty
         End If
     End Sub
+    Private _NormalBounds As Rectangle
 
     Private Sub miFindNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miFindNext.Click
         Dim wndParent As frmDocumentParent = DirectCast(Me.dckPanel.ActiveDocument, frmDocumentParent)

@@ -277,7 +277,7 @@ Public Class EditorTests
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
-    Public Sub J23_View_Zoom_Folding_Toolbox_FullScreen(office As Boolean)
+    Public Sub J23_View_Zoom_Folding_Toolbox(office As Boolean)
         Dim main As frmMain = UI.MainForm()
         Dim wnd As frmDocumentParent = Edit(office, "<button id=""b1""/>")
         main.miZoomIn.PerformClick()
@@ -306,14 +306,6 @@ Public Class EditorTests
         main.miViewToolbox.PerformClick()
         Assert.True(main.ToolboxWindow.Visible)
         Assert.Equal(state, main.ToolboxWindow.DockState)
-
-        main.miFullScreen.PerformClick()
-        Assert.Equal({FormBorderStyle.None.ToString(), "False"}, {main.FormBorderStyle.ToString(), main.msAppBar.Visible.ToString()})
-        ' Mono with no window manager never reports the window maximized, so the second click is
-        ' not checked here; the window is put back as it does.
-        main.WindowState = FormWindowState.Normal
-        main.FormBorderStyle = FormBorderStyle.Sizable
-        main.msAppBar.Visible = True
     End Sub
 
     <Theory>

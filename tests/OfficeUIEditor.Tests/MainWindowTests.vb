@@ -1,5 +1,5 @@
 ''' <summary>
-''' The main window as the program starts it, and what its File menu opens (J6, J7).
+''' The main window as the program starts it, what its File menu opens, and full screen (J6, J7, J23).
 ''' </summary>
 Public Class MainWindowTests
 
@@ -53,6 +53,25 @@ Public Class MainWindowTests
         Using pkg As Package = Package.Open(file, FileMode.Open, FileAccess.Read)
             Assert.Single(pkg.GetRelationshipsByType("http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub J23_FullScreen_F11TwiceRestoresTheWindow()
+        Dim main As frmMain = UI.MainForm()
+        Dim state As FormWindowState = main.WindowState
+        Dim size As Size = main.Size
+        F11(main)
+        Assert.Equal({"None", "False"}, {main.FormBorderStyle.ToString(), main.msAppBar.Visible.ToString()})
+        F11(main)
+        Assert.Equal({"Sizable", "True", state.ToString(), size.ToString()}, {main.FormBorderStyle.ToString(), main.msAppBar.Visible.ToString(), main.WindowState.ToString(), main.Size.ToString()})
+    End Sub
+
+    ''' <summary>
+    ''' F11 pressed on the main window: the form hands the key to its menu's shortcuts.
+    ''' </summary>
+    Private Shared Sub F11(main As frmMain)
+        GetType(Form).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {Message.Create(main.Handle, &H100, New IntPtr(Keys.F11), IntPtr.Zero), Keys.F11})
+        UI.Pump(500)
     End Sub
 
 End Class
