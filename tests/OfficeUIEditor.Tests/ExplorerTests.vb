@@ -200,10 +200,12 @@ Public Class ExplorerTests
         Menu(wnd, ex.cmiRemoveCustomUI, "CustomUI Parts", "RibbonX12")
         Menu(wnd, ex.cmiAdd2007CustomUI)
         Assert.StartsWith("CustomUI Parts(RibbonX12) CustomUI Images() ", Tree(wnd))
+        wnd.OpenPart(XMLParts.RibbonX12)
+        Assert.Equal("", wnd.Editor.Text)
         Assert.True(wnd.Save())
         wnd.Close()
         Using pkg As Package = Package.Open(file, FileMode.Open, FileAccess.Read)
-            Assert.True(pkg.PartExists(New Uri("/customUI/customUI.xml", UriKind.Relative)))
+            Assert.Equal(0L, pkg.GetPart(New Uri("/customUI/customUI.xml", UriKind.Relative)).GetStream().Length)
             Assert.False(pkg.PartExists(New Uri("/customUI/_rels/customUI.xml.rels", UriKind.Relative)))
         End Using
     End Sub

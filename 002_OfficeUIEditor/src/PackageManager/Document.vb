@@ -161,7 +161,9 @@ Namespace PackageManager
             If Part(partType) Then Return False
 
             Dim target As New Uri(_PartUri(partType), UriKind.Relative)
-            m_Package.CreatePart(target, "application/xml")
+            ' Opened once with Create: under Mono a part made again where one was deleted reads the
+            ' deleted part's content until then.
+            m_Package.CreatePart(target, "application/xml").GetStream(IO.FileMode.Create).Dispose()
             m_Package.CreateRelationship(target, IO.Packaging.TargetMode.Internal, _RelationshipType(partType))
             IsDirty = True
             Return True
