@@ -59,19 +59,18 @@ Public Class Excel
         ''' Returns an open file dialog object.
         ''' </summary>
         Public Function OpenDialog() As OpenFileDialog
-            Using dlg As New OpenFileDialog()
-                With dlg
-                    .Title = My.Resources.idsOpenDocumentDialogTitle
-                    ' The all-documents entry comes first, so it is the default choice.
-                    .Filter = My.Resources.idsFilterExcelAllDocuments & "|" & String.Join("|", _Filters())
-                    .FilterIndex = 0
-                    .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-                    .RestoreDirectory = True
-                    .AddExtension = True
-                    .AutoUpgradeEnabled = True
-                End With
-                Return dlg
-            End Using
+            Dim dlg As New OpenFileDialog()
+            With dlg
+                .Title = My.Resources.idsOpenDocumentDialogTitle
+                ' The all-documents entry comes first, so it is the default choice.
+                .Filter = My.Resources.idsFilterExcelAllDocuments & "|" & String.Join("|", _Filters())
+                .FilterIndex = 0
+                .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                .RestoreDirectory = True
+                .AddExtension = True
+                .AutoUpgradeEnabled = True
+            End With
+            Return dlg
         End Function
 
         ''' <summary>
@@ -82,16 +81,15 @@ Public Class Excel
         End Function
 
         Private Function _SaveDialog(ByVal title As String, ByVal filter As String) As SaveFileDialog
-            Using dlg As New SaveFileDialog()
-                With dlg
-                    .Title = title
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    .Filter = filter
-                    .FilterIndex = 0
-                End With
-                Return dlg
-            End Using
+            Dim dlg As New SaveFileDialog()
+            With dlg
+                .Title = title
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                .Filter = filter
+                .FilterIndex = 0
+            End With
+            Return dlg
         End Function
     End Class
 
@@ -111,9 +109,9 @@ Public Class Excel
 
 #Region "Private members"
     Private Sub _StoreContentType(ByVal strExt As String)
-        ' Matches the lower-case enum names only; any other extension leaves the content type as
-        ' it was, Nothing on a fresh instance.
-        Select Case strExt
+        ' Matches the enum names in lower case, so "XLSM" gives xlsm; any other extension leaves the
+        ' content type as it was, Nothing on a fresh instance.
+        Select Case strExt.ToLower()
             Case eXLFileFormat.xlsx.ToString()
                 m_WorkbookContentType = spreadsheetml & "sheet.main+xml"
             Case eXLFileFormat.xlsm.ToString()

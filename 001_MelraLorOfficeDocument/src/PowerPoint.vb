@@ -40,48 +40,46 @@ Public Class PowerPoint
         ''' <param name="Filter">Filter level to be used. The filter can be used
         ''' to only show files for specific Power File version.</param>
         Public Function SaveDialog(ByVal Filter As PowerPoint.ePPFileFormats) As SaveFileDialog
-            Using dlg As New SaveFileDialog()
-                With dlg
-                    .Title = "Save As Microsoft PowerPoint File"
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    ' A Filter value outside the enum leaves the dialog's filter unset.
-                    Select Case Filter
-                        Case ePPFileFormats.pptx
-                            .Filter = My.Resources.Resources.idsFilterPowerPointPptxDocuments
-                        Case ePPFileFormats.pptm
-                            .Filter = My.Resources.Resources.idsFilterPowerPointPptmDocuments
-                        Case ePPFileFormats.potx
-                            .Filter = My.Resources.Resources.idsFilterPowerPointPotxDocuments
-                        Case ePPFileFormats.potm
-                            .Filter = My.Resources.Resources.idsFilterPowerPointPotmDocuments
-                    End Select
-                    .FilterIndex = 0
-                End With
-                Return dlg
-            End Using
+            Dim dlg As New SaveFileDialog()
+            With dlg
+                .Title = "Save As Microsoft PowerPoint File"
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                ' A Filter value outside the enum leaves the dialog's filter unset.
+                Select Case Filter
+                    Case ePPFileFormats.pptx
+                        .Filter = My.Resources.Resources.idsFilterPowerPointPptxDocuments
+                    Case ePPFileFormats.pptm
+                        .Filter = My.Resources.Resources.idsFilterPowerPointPptmDocuments
+                    Case ePPFileFormats.potx
+                        .Filter = My.Resources.Resources.idsFilterPowerPointPotxDocuments
+                    Case ePPFileFormats.potm
+                        .Filter = My.Resources.Resources.idsFilterPowerPointPotmDocuments
+                End Select
+                .FilterIndex = 0
+            End With
+            Return dlg
         End Function
 
         ''' <summary>
         ''' Returns a save file dialog object.
         ''' </summary>
         Public Function SaveDialog() As SaveFileDialog
-            Using dlg As New SaveFileDialog()
-                With dlg
-                    .Title = "Save As Microsoft PowerPoint File"
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    ' Entries are joined with "|". Each resource must therefore itself be a
-                    ' "description|pattern" pair, or the Filter string becomes invalid.
-                    .Filter = _
-                        My.Resources.Resources.idsFilterPowerPointPptxDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPptmDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPotxDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPotmDocuments
-                    .FilterIndex = 0
-                End With
-                Return dlg
-            End Using
+            Dim dlg As New SaveFileDialog()
+            With dlg
+                .Title = "Save As Microsoft PowerPoint File"
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                ' Entries are joined with "|". Each resource must therefore itself be a
+                ' "description|pattern" pair, or the Filter string becomes invalid.
+                .Filter = _
+                    My.Resources.Resources.idsFilterPowerPointPptxDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPptmDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPotxDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPotmDocuments
+                .FilterIndex = 0
+            End With
+            Return dlg
         End Function
 
         ''' <summary>
@@ -98,44 +96,42 @@ Public Class PowerPoint
             Else
                 t = String.Format(t, "2010")
             End If
-            Using dlg As New SaveFileDialog()
-                With dlg
-                    .Title = t
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    .Filter = _
-                        My.Resources.Resources.idsFilterPowerPointPptxDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPptmDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPotxDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPotmDocuments
-                    .FilterIndex = 0
-                End With
-                Return dlg
-            End Using
+            Dim dlg As New SaveFileDialog()
+            With dlg
+                .Title = t
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                .Filter = _
+                    My.Resources.Resources.idsFilterPowerPointPptxDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPptmDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPotxDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPotmDocuments
+                .FilterIndex = 0
+            End With
+            Return dlg
         End Function
 
         ''' <summary>
         ''' Returns an open file dialog object.
         ''' </summary>
         Public Function OpenDialog() As OpenFileDialog
-            Using dlg As New OpenFileDialog()
-                With dlg
-                    .Title = My.Resources.Resources.idsOpenDocumentDialogTitle
-                    ' The all-documents entry comes first, so it is the default choice.
-                    .Filter = My.Resources.Resources.idsFilterPowerPointAllDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPptxDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPptmDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPotxDocuments _
-                        & "|" & My.Resources.Resources.idsFilterPowerPointPotmDocuments
-                    .FilterIndex = 0
-                    .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-                    ' The process's current directory is restored after the dialog closes.
-                    .RestoreDirectory = True
-                    .AddExtension = True
-                    .AutoUpgradeEnabled = True
-                End With
-                Return dlg
-            End Using
+            Dim dlg As New OpenFileDialog()
+            With dlg
+                .Title = My.Resources.Resources.idsOpenDocumentDialogTitle
+                ' The all-documents entry comes first, so it is the default choice.
+                .Filter = My.Resources.Resources.idsFilterPowerPointAllDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPptxDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPptmDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPotxDocuments _
+                    & "|" & My.Resources.Resources.idsFilterPowerPointPotmDocuments
+                .FilterIndex = 0
+                .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                ' The process's current directory is restored after the dialog closes.
+                .RestoreDirectory = True
+                .AddExtension = True
+                .AutoUpgradeEnabled = True
+            End With
+            Return dlg
         End Function
 
 
@@ -214,7 +210,9 @@ Public Class PowerPoint
         nsmgr.AddNamespace("r", relationshipNamespace)
 
         Dim doc As New XmlDocument(nt)
-        doc.Load(p.GetStream())
+        Using s As Stream = p.GetStream()
+            doc.Load(s)
+        End Using
 
         ' When xpath matches no node, the part is left unchanged.
         If (Not IsNothing(doc.SelectSingleNode(xpath, nsmgr))) Then
@@ -223,7 +221,9 @@ Public Class PowerPoint
                 doc.SelectSingleNode(xpath, nsmgr).Value = r.Id
                 ' Opening the part stream with FileMode.Create replaces the part's whole content
                 ' with the edited document.
-                doc.Save(p.GetStream(FileMode.Create, FileAccess.ReadWrite))
+                Using s As Stream = p.GetStream(FileMode.Create, FileAccess.ReadWrite)
+                    doc.Save(s)
+                End Using
             Next
         End If
     End Sub
@@ -250,7 +250,9 @@ Public Class PowerPoint
         Next
 
         xmlDoc.LoadXml(fileStream)
-        xmlDoc.Save(part.GetStream(FileMode.Create, FileAccess.Write))
+        Using s As Stream = part.GetStream(FileMode.Create, FileAccess.Write)
+            xmlDoc.Save(s)
+        End Using
         xmlDoc = Nothing
         Return part
     End Function
@@ -262,14 +264,17 @@ Public Class PowerPoint
         pptPackage.CreateRelationship(pptPart.Uri, TargetMode.Internal, relType)
         Dim xmlDoc As New XmlDocument
         xmlDoc.LoadXml(fileStream)
-        xmlDoc.Save(pptPart.GetStream(FileMode.Create, FileAccess.Write))
+        Using s As Stream = pptPart.GetStream(FileMode.Create, FileAccess.Write)
+            xmlDoc.Save(s)
+        End Using
         Return pptPart
     End Function
 
     Private Sub _StoreContentType(ByVal strExt As String)
-        Select Case strExt
-            ' Enum.GetName returns the member name, such as "pptx". Renaming an enum member
-            ' therefore changes which extension is accepted.
+        Select Case strExt.ToLower()
+            ' Enum.GetName returns the member name, such as "pptx", which the extension is matched
+            ' against in lower case. Renaming an enum member therefore changes which extension is
+            ' accepted.
             Case [Enum].GetName(GetType(ePPFileFormats), ePPFileFormats.pptx)
                 m_eType = ePPFileFormats.pptx
                 m_PPTContentType = mainPartContentType
@@ -371,8 +376,8 @@ Public Class PowerPoint
     ''' <param name="FullPath">The complete path to the file including the file name and extension.</param>
     Public Function GeneratePresentation(ByVal FullPath As String) As Boolean
         m_FullPath = FullPath
-        ' The extension is passed without its dot, so "deck.pptm" gives "pptm". The match is
-        ' case-sensitive. "PPTX" or any other extension matches no case, so m_eType and
+        ' The extension is passed without its dot, so "deck.pptm" gives "pptm". The match ignores
+        ' case, so "PPTX" gives pptx. Any other extension matches no case, so m_eType and
         ' m_PPTContentType keep their previous values, and on a fresh instance the content type is
         ' Nothing.
         _StoreContentType(Path.GetExtension(FullPath).Replace(".", ""))

@@ -143,10 +143,10 @@ Public Class Word
     ' *
     ' *********************************************************************************
     Private Sub _StoreContentType(strExt As String)
-        ' Matches the exact lower-case enum names, so ".DOCX", an unknown extension or no
-        ' extension matches no case. In that case m_eType and m_DocumentContentType keep whatever
-        ' they held before.
-        Select Case strExt
+        ' The extension is matched in lower case against the enum names, so "DOCX" selects docx.
+        ' An unknown extension or none matches no case, and m_eType and m_DocumentContentType then
+        ' keep whatever they held before.
+        Select Case strExt.ToLower()
             Case System.Enum.GetName(GetType(eWDFileFormats), eWDFileFormats.docx)
                 m_eType = eWDFileFormats.docx
                 m_DocumentContentType = "application/vnd.openxmlformats-officedocument.wordprocessingml.document.main+xml"
@@ -241,9 +241,9 @@ Public Class Word
     ' *
     ' *********************************************************************************
     Private Function _Generate() As Boolean
+        Dim pkg As Package = Nothing
         Try
 
-            Dim pkg As Package = Nothing
             Dim u As Uri
             Dim partDummy As PackagePart
             Dim partWorkbook As PackagePart
@@ -361,7 +361,8 @@ Public Class Word
 
             Return True
         Catch ex As Exception
-
+            ' The package is closed, so that the file is not left open.
+            If pkg IsNot Nothing Then pkg.Close()
 
             Return False
         End Try
@@ -459,34 +460,32 @@ Public Class Word
         ''' Shows only the single filter that matches the requested format.
         ''' </summary>
         Public Function SaveDialog(ByVal Filter As eWDFileFormats) As SaveFileDialog
-            Using fdlgSaveAs As New SaveFileDialog
-                With fdlgSaveAs
+            Dim fdlgSaveAs As New SaveFileDialog
+            With fdlgSaveAs
 
-                    ' Set SaveAs dialog box properties.
-                    .Title = "Save As Microsoft Word File"
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    Select Case Filter
-                        Case eWDFileFormats.docx
-                            .Filter = My.Resources.idsFilterWordDocxDocuments
+                ' Set SaveAs dialog box properties.
+                .Title = "Save As Microsoft Word File"
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                Select Case Filter
+                    Case eWDFileFormats.docx
+                        .Filter = My.Resources.idsFilterWordDocxDocuments
 
-                        Case eWDFileFormats.docm
-                            .Filter = My.Resources.idsFilterWordDocmDocuments
+                    Case eWDFileFormats.docm
+                        .Filter = My.Resources.idsFilterWordDocmDocuments
 
-                        Case eWDFileFormats.dotx
-                            .Filter = My.Resources.idsFilterWordDotxDocuments
+                    Case eWDFileFormats.dotx
+                        .Filter = My.Resources.idsFilterWordDotxDocuments
 
-                        Case eWDFileFormats.dotm
-                            .Filter = My.Resources.idsFilterWordDotmDocuments
-                     End Select
+                    Case eWDFileFormats.dotm
+                        .Filter = My.Resources.idsFilterWordDotmDocuments
+                 End Select
 
-                    .FilterIndex = 0
+                .FilterIndex = 0
 
-                End With
+            End With
 
-                Return fdlgSaveAs
-
-            End Using
+            Return fdlgSaveAs
         End Function
 
         ' *********************************************************************************
@@ -497,24 +496,22 @@ Public Class Word
         ' *
         ' *********************************************************************************
         Public Function SaveDialog() As SaveFileDialog
-            Using fdlgSaveAs As New SaveFileDialog
-                With fdlgSaveAs
+            Dim fdlgSaveAs As New SaveFileDialog
+            With fdlgSaveAs
 
-                    ' Set SaveAs dialog box properties.
-                    .Title = "Save As Microsoft Word File"
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    ' Each resource string must itself be a "description|pattern" pair. Otherwise
-                    ' joining them with "|" gives an odd number of segments and the Filter setter
-                    ' rejects it.
-                    .Filter = My.Resources.idsFilterWordDocxDocuments + "|" + My.Resources.idsFilterWordDocmDocuments + "|" + My.Resources.idsFilterWordDotxDocuments + "|" + My.Resources.idsFilterWordDotmDocuments
-                    .FilterIndex = 0
+                ' Set SaveAs dialog box properties.
+                .Title = "Save As Microsoft Word File"
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                ' Each resource string must itself be a "description|pattern" pair. Otherwise
+                ' joining them with "|" gives an odd number of segments and the Filter setter
+                ' rejects it.
+                .Filter = My.Resources.idsFilterWordDocxDocuments + "|" + My.Resources.idsFilterWordDocmDocuments + "|" + My.Resources.idsFilterWordDotxDocuments + "|" + My.Resources.idsFilterWordDotmDocuments
+                .FilterIndex = 0
 
-                End With
+            End With
 
-                Return fdlgSaveAs
-
-            End Using
+            Return fdlgSaveAs
         End Function
         ' *********************************************************************************
         ' *
@@ -536,21 +533,19 @@ Public Class Word
             End If
 
 
-            Using fdlgSaveAs As New SaveFileDialog
-                With fdlgSaveAs
+            Dim fdlgSaveAs As New SaveFileDialog
+            With fdlgSaveAs
 
-                    ' Set SaveAs dialog box properties.
-                    .Title = sTitle
-                    .AutoUpgradeEnabled = True
-                    .AddExtension = True
-                    .Filter = My.Resources.idsFilterWordDocxDocuments + "|" + My.Resources.idsFilterWordDocmDocuments + "|" + My.Resources.idsFilterWordDotxDocuments + "|" + My.Resources.idsFilterWordDotmDocuments
-                    .FilterIndex = 0
+                ' Set SaveAs dialog box properties.
+                .Title = sTitle
+                .AutoUpgradeEnabled = True
+                .AddExtension = True
+                .Filter = My.Resources.idsFilterWordDocxDocuments + "|" + My.Resources.idsFilterWordDocmDocuments + "|" + My.Resources.idsFilterWordDotxDocuments + "|" + My.Resources.idsFilterWordDotmDocuments
+                .FilterIndex = 0
 
-                End With
+            End With
 
-                Return fdlgSaveAs
-
-            End Using
+            Return fdlgSaveAs
         End Function
 
         ' *********************************************************************************
@@ -561,27 +556,26 @@ Public Class Word
         ' *
         ' *********************************************************************************
         Public Function OpenDialog() As OpenFileDialog
-            Using fdlgOpen As New OpenFileDialog
-                With fdlgOpen
+            Dim fdlgOpen As New OpenFileDialog
+            With fdlgOpen
 
-                    ' Set Open dialog box properties.
-                    .Title = My.Resources.idsOpenDocumentDialogTitle
-                    ' The "all documents" entry comes first, so the list order is all, docx, docm,
-                    ' dotx, dotm.
-                    .Filter = My.Resources.idsFilterWordAllDocuments + "|" + My.Resources.idsFilterWordDocxDocuments + "|" + My.Resources.idsFilterWordDocmDocuments + "|" + My.Resources.idsFilterWordDotxDocuments + "|" + My.Resources.idsFilterWordDotmDocuments
-                    .FilterIndex = 0
-                    .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-                    ' Puts the process current directory back after the dialog closes, so a folder
-                    ' picked by the user does not change later relative paths.
-                    .RestoreDirectory = True
-                    .AddExtension = True
-                    .AutoUpgradeEnabled = True
+                ' Set Open dialog box properties.
+                .Title = My.Resources.idsOpenDocumentDialogTitle
+                ' The "all documents" entry comes first, so the list order is all, docx, docm,
+                ' dotx, dotm.
+                .Filter = My.Resources.idsFilterWordAllDocuments + "|" + My.Resources.idsFilterWordDocxDocuments + "|" + My.Resources.idsFilterWordDocmDocuments + "|" + My.Resources.idsFilterWordDotxDocuments + "|" + My.Resources.idsFilterWordDotmDocuments
+                .FilterIndex = 0
+                .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                ' Puts the process current directory back after the dialog closes, so a folder
+                ' picked by the user does not change later relative paths.
+                .RestoreDirectory = True
+                .AddExtension = True
+                .AutoUpgradeEnabled = True
 
 
-                End With
+            End With
 
-                Return fdlgOpen
-            End Using
+            Return fdlgOpen
         End Function
 #End Region
 

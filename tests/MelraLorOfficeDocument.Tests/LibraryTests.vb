@@ -72,6 +72,7 @@ Public Class LibraryTests
     <InlineData("docm", "application/vnd.ms-word.document.macroEnabled.main+xml")>
     <InlineData("dotx", "application/vnd.openxmlformats-officedocument.wordprocessingml.template.main+xml")>
     <InlineData("dotm", "application/vnd.ms-word.template.macroEnabledTemplate.main+xml")>
+    <InlineData("DOCM", "application/vnd.ms-word.document.macroEnabled.main+xml")>
     Public Sub J1_GenerateDocument_MainPartByExtension_2010AddsStylesAndSettings(ext As String, ct As String)
         For v As Integer = 0 To 1
             Using pkg As Package = Package.Open(NewFile(ext, v), FileMode.Open, FileAccess.Read)
@@ -146,20 +147,18 @@ Public Class LibraryTests
     End Sub
 
     ''' <summary>
-    ''' The extension is matched against the lower-case format names: an upper-case or unknown one
-    ''' leaves the main content type unset, so generating fails, and so does SaveAs (after deleting
-    ''' the main part; under Mono the package then holds a part with no content type and cannot be
-    ''' flushed, so it is not closed here).
+    ''' An unknown extension leaves the main content type unset, so generating fails, leaving the
+    ''' file free, and so does SaveAs (after deleting the main part; under Mono the package then
+    ''' holds a part with no content type and cannot be flushed, so it is not closed here).
     ''' </summary>
     <Theory>
-    <InlineData("DOCX", "docx")>
     <InlineData("doc", "docx")>
-    <InlineData("PPTX", "pptx")>
     <InlineData("ppt", "pptx")>
-    <InlineData("XLSX", "xlsx")>
     <InlineData("xls", "xlsx")>
-    Public Sub Rule_UpperCaseOrUnknownExtension_IsRefused(ext As String, goodExt As String)
-        Assert.False(Make(ext, 1, Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & ext)))
+    Public Sub Rule_UnknownExtension_IsRefused(ext As String, goodExt As String)
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & ext)
+        Assert.False(Make(ext, 1, file))
+        IO.File.Open(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
         Assert.False(SaveAs(Package.Open(NewFile(goodExt, 1), FileMode.Open, FileAccess.ReadWrite), goodExt, "new." & ext))
     End Sub
 
