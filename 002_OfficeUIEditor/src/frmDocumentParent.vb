@@ -250,10 +250,11 @@ Public Class frmDocumentParent
 
                 Return True
             Else
-                ' Package's parent window opens the SaveAs dialog.
+                ' Package's parent window opens the SaveAs dialog. The package stays new when the
+                ' dialog is cancelled, and nothing was saved.
                 Call SaveAs()
 
-                Return True
+                Return Not Package.isNew
             End If
         Catch ex As Exception
             Call ShowError(ex.Message)
@@ -284,8 +285,8 @@ Public Class frmDocumentParent
             _EditorWindow.Scintilla1.Modified = False
         End If
 
-        ' Retrieve the file extension.
-        extension = Path.GetExtension(Package.FileName).Replace(".", String.Empty)
+        ' Retrieve the file extension, in lower case as the format names are.
+        extension = Path.GetExtension(Package.FileName).Replace(".", String.Empty).ToLower()
 
         ' Select Case True runs the first Case whose test is True. Only extensions starting with
         ' "xl", "do", "pp" or "po" select a dialog.
@@ -459,14 +460,14 @@ Public Class frmDocumentParent
                     ' Load CallBacksBuilder class and parse the XML text.
                     sb = CallbacksBuilder.GenerateCallback(doc)
 
-                    ' Exceptions from parsing or generation are caught and nothing is shown.
+                    ' Exceptions from parsing or generation are caught and shown as errors.
                     If sb Is Nothing OrElse sb.Length = 0 Then
                         MessageBox.Show(My.Resources.idsNoCallback, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
                         Call AddCallbacksTab(sb.ToString())
                     End If
                 Catch ex As Exception
-
+                    Call ShowError(ex.Message)
                 End Try
             End If
         End If
@@ -593,7 +594,7 @@ Public Class frmDocumentParent
 
                 If strRegEx IsNot Nothing Then Range = _EditorWindow.Scintilla1.FindReplace.Find(strRegEx.Replace("'", ""))
 
-                vldErrors.errorLine = If(Range Is Nothing, xmlErr.LineNumber, Range.EndingLine.VisibleLineNumber + 1)
+                vldErrors.errorLine = If(Range Is Nothing, xmlErr.LineNumber, Range.EndingLine.Number + 1)
                 vldErrors.errorMsg = My.Resources.idsInvalidXmL
                 vldErrors.errorFix = xmlErr.Message
             End If
@@ -861,7 +862,7 @@ Public Class frmDocumentParent
 
                 vldErrors = New ValidationErrors()
                 vldErrors.customUIPart = [Enum].GetName(GetType(OfficeUIEditor.modGlobal.XMLParts), Me.ActivePart)
-                vldErrors.errorLine = range.EndingLine.VisibleLineNumber + 1
+                vldErrors.errorLine = range.EndingLine.Number + 1
 
                 If strMessage = Nothing Then
                     ' Without an inner message, the message is the text after the first ". ".
@@ -955,9 +956,8 @@ Public Class frmDocumentParent
 
         ' Toggling a Bookmark on the current line
         Dim line As ScintillaNet.Line = _EditorWindow.Scintilla1.Lines(_EditorWindow.Scintilla1.Caret.LineNumber)
-        ' Any marker on the line, including validation marker 2, leads here to deleting bookmark 1
-        ' instead of adding one.
-        If line.GetMarkerMask() = 0 Then
+        ' Only the bookmark's own bit counts, so a line with validation marker 2 takes one too.
+        If (line.GetMarkerMask() And _EditorWindow.Scintilla1.Markers.Item(1).Mask) = 0 Then
             ' There is no Mask so we carete a bookmark
             line.AddMarker(1)
         Else
@@ -1577,7 +1577,8 @@ Public Class frmDocumentParent
         Try
             ' GDI+ reports an undecodable file as OutOfMemoryException; other exceptions, such as
             ' a missing file, propagate to the caller.
-            Dim image As Image = Image.FromFile(fileName)
+            ' The image is disposed at once, so the file is not left open.
+            Image.FromFile(fileName).Dispose()
 
             Return True
         Catch ex As System.OutOfMemoryException
@@ -1592,10 +1593,9 @@ Public Class frmDocumentParent
     ''' <returns>True if extension supports are in the list or false if not in the list.</returns>
     ''' <remarks></remarks>
     Private Function _isValidDocument(ByVal fileName As String)
-        Dim fileType As String = Path.GetExtension(fileName).Replace(".", "")
+        Dim fileType As String = Path.GetExtension(fileName).Replace(".", "").ToLower()
 
-        ' Contains accepts "xlsx", "xlsm", "docx", "dotm", "pptx", "potx" and similar. The test is
-        ' case-sensitive, so "DOCX" does not match.
+        ' Contains accepts "xlsx", "xlsm", "docx", "dotm", "pptx", "potx" and similar, in any case.
         If fileType.Contains("xls") Or _
            fileType.Contains("xlt") Or fileType.Contains("xla") Or _
            fileType.Contains("doc") Or fileType.Contains("dot") Or _

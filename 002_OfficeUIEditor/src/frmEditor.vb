@@ -409,9 +409,8 @@ Public Class frmEditor
     ''' </summary>
     Private Sub Scintilla1_MarginClick1(ByVal sender As Object, ByVal e As ScintillaNet.MarginClickEventArgs) Handles Scintilla1.MarginClick
         If e.Margin.IsMarkerMargin = True Then
-            ' Any marker on the line counts, including the error marker 2, so a click on such a
-            ' line deletes marker 1 instead of adding it.
-            If e.Line.GetMarkerMask > 0 Then
+            ' Only the bookmark's own bit counts, so a line with the error marker 2 takes one too.
+            If (e.Line.GetMarkerMask And Scintilla1.Markers(1).Mask) > 0 Then
                 e.Line.DeleteMarker(1)
             Else : e.Line.AddMarker(1)
             End If
@@ -597,7 +596,7 @@ Public Class frmEditor
         'Remove all selected CustomUIImages from the Document (it will stay untouched in the CustomUIEditor's memory)
         Dim frm As frmDocumentParent = CType(Me.ParentForm, frmDocumentParent)
 
-        If ListView1.SelectedItems.Count = 0 Then Exit Sub
+        If ListView1.SelectedItems.Count = 0 Then ListView1.ResumeLayout() : Exit Sub
         If MessageBox.Show("The selected images will be removed from this customUI." & vbNewLine & vbNewLine _
                            & My.Resources.frmDocumentImages_DeleteMsg2, My.Application.Info.ProductName, _
                             MessageBoxButtons.YesNo, MessageBoxIcon.Question) _
@@ -605,8 +604,8 @@ Public Class frmEditor
             For Each itm As ListViewItem In ListView1.SelectedItems
                 If itm.Selected Then
                     ' The image is removed from the part before its row, so a failed removal keeps
-                    ' the row and stops the loop.
-                    If Not m_Part.RemoveImage(itm.Text) Then Exit Sub
+                    ' the row and stops the loop (the layout resumed).
+                    If Not m_Part.RemoveImage(itm.Text) Then ListView1.ResumeLayout() : Exit Sub
                     itm.Remove()
                 End If
             Next

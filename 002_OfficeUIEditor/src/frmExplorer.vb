@@ -64,6 +64,9 @@ Public Class frmExplorer
         ' only needs to call this again.
         Me.tvOutline.Nodes.Clear()
         Me.lstImages.Items.Clear()
+        ' The list's pictures go with its items, or each reload would add them again.
+        Me.lstImages.SmallImageList.Images.Clear()
+        Me.lstImages.LargeImageList.Images.Clear()
 
         Dim parentNode As TreeNode = Nothing
         Dim customUIPartsNode As TreeNode = Nothing
@@ -990,7 +993,7 @@ Public Class frmExplorer
     ''
     Private Sub lstImages_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstImages.KeyDown
         ' Delete and F2 act only when the focused item is a CustomUI image. On any other image
-        ' type, every key shows the message below instead. Delete removes all selected items, not
+        ' type, Delete shows the message below instead. Delete removes all selected items, not
         ' just the focused one.
         If Me.lstImages.SelectedItems.Count > 0 AndAlso Me.lstImages.FocusedItem.Selected Then
             Dim ic As ImageContainer = CType(Me.lstImages.FocusedItem.Tag, Images.ImageContainer)
@@ -1012,7 +1015,7 @@ Public Class frmExplorer
                     Case Keys.F2
                         Me.lstImages.FocusedItem.BeginEdit()
                 End Select
-            Else
+            ElseIf e.KeyCode = Keys.Delete Then
                 MessageBox.Show(String.Concat("Media images cannot be deleted through ", My.Application.Info.ProductName, ". They can only be deleted from inside the Office application."), My.Application.Info.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End If

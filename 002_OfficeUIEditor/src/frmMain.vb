@@ -145,10 +145,12 @@ Public Class frmMain
         ' This reads the command line registered for opening http links. "Not Found" is returned
         ' when the value is absent.
         Dim sBrowser As String = CStr(My.Computer.Registry.GetValue("HKEY_CLASSES_ROOT\HTTP\shell\open\command", "", "Not Found"))
-        ' This expects the value to begin with a quoted executable path. For "C:\b\x.exe" -- "%1",
-        ' the split gives "", C:\b\x.exe, " -- ", %1, "", and element 1 is the executable. It is
-        ' used only as an icon source for the jump list links.
+        ' A value that begins with a quoted executable path, such as "C:\b\x.exe" -- "%1", splits
+        ' into "", C:\b\x.exe, " -- ", %1, "", and element 1 is the executable. An unquoted value
+        ' such as C:\b\x.exe %1 gives its text up to the first space. It is used as an icon
+        ' source for the jump list links and to open the update page.
         Dim parts() As String = Split(sBrowser, """")
+        If parts.Length < 2 Then Return Split(sBrowser, " ")(0)
         Return parts(1)
     End Function
 
@@ -634,8 +636,9 @@ Public Class frmMain
         Dim Version As String = String.Format("{0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Build)
         Dim link As String = "http://www.ribbon-editor.example/index.php/RibbonEditor/Version/"
         ' The default browser is started with the URL, as the jump list's links do: Mono opens no
-        ' URL handed to Process.Start alone.
-        Process.Start(CStr(Me._GetDefaultBrowser()), link & Version)
+        ' URL handed to Process.Start alone. With no browser registered, the URL is handed over.
+        Dim browser As String = CStr(Me._GetDefaultBrowser())
+        If IO.File.Exists(browser) Then Process.Start(browser, link & Version) Else Process.Start(link & Version)
     End Sub
 
     Private Sub miAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miAbout.Click

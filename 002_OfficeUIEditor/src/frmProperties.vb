@@ -17,12 +17,8 @@ Public Class frmProperties
         _Properties = New PackageManager.Properties(Document)
 
         For Each eType As PackageManager.Properties.eProperties In [Enum].GetValues(GetType(PackageManager.Properties.eProperties))
-            Dim value As String = ""
-            Try
-                value = _Properties.GetProperty(eType)
-            Catch ex As InvalidOperationException
-                ' CDate of an unset date property finds no value; the field is shown empty.
-            End Try
+            ' An unset date property comes back as Nothing, and the field is shown empty.
+            Dim value As String = _Properties.GetProperty(eType)
 
             Dim lbl As New Label()
             lbl.AutoSize = True

@@ -40,6 +40,8 @@ Module modGlobal
             Dim tmpImage As System.Drawing.Image
 
             tmpImage = System.Drawing.Image.FromFile(fileName)
+            ' Disposed at once, so the file is not left open.
+            tmpImage.Dispose()
             Return True
         Catch ex As OutOfMemoryException
             ' Image.FromFile reports an unreadable or unsupported image format this way; a missing
@@ -50,10 +52,10 @@ Module modGlobal
     End Function
 
     Friend Function _IsValidDocument(ByVal fileName As String) As Boolean
-        Dim sExt As String = System.IO.Path.GetExtension(fileName).Replace(".", "")
+        Dim sExt As String = System.IO.Path.GetExtension(fileName).Replace(".", "").ToLower()
 
-        ' Only the prefix is checked, case-sensitively: "docx", "xlsm" and "potx" pass, "DOCX"
-        ' does not. A file with no extension fails every test.
+        ' Only the prefix is checked, in lower case: "docx", "xlsm", "potx" and "DOCX" pass. A
+        ' file with no extension fails every test.
         If sExt.StartsWith("xl") Or sExt.StartsWith("do") Or _
         sExt.StartsWith("pp") Or sExt.StartsWith("po") Then
             Return True

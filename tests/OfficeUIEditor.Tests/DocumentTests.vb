@@ -13,7 +13,7 @@ Public Class DocumentTests
     ''' </summary>
     Friend Shared Function NewFile(ext As String) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & ext)
-        Select Case ext(0)
+        Select Case Char.ToLower(ext(0))
             Case "d"c : Assert.True(New Word(CType(1, Word.eWDVersions)).GenerateDocument(file))
             Case "p"c : Assert.True(New PowerPoint(CType(1, PowerPoint.ePPVersions)).GeneratePresentation(file))
             Case Else : Assert.True(New Excel(Excel.eXLVersion.xlVersion2010).GenerateWorkbook(file))
@@ -128,6 +128,17 @@ Public Class DocumentTests
             Assert.True(doc.Images.FromDocument.RemoveImage("/customUI/images/logo.png"))
             Assert.Empty(doc.GetPart(Part.CustomUIParts.RibbonX12).GetImages())
             Assert.Empty(doc.Images.FromDocument.GetImportedImages())
+        End Using
+        ' Office writes both relationships relative to their sources: renamed, the package's
+        ' still leads to the image.
+        file = ExplorerTests.OfficeFile()
+        Using pkg As Package = Package.Open(file, FileMode.Open, FileAccess.ReadWrite)
+            pkg.CreateRelationship(New Uri("customUI/images/smile.png", UriKind.Relative), TargetMode.Internal, ImageType, "smile")
+        End Using
+        Using doc As New Document(file)
+            Assert.True(doc.Images.FromDocument.RenameImage("smile", "smile2"))
+            Dim rel As PackageRelationship = doc.Package.GetRelationship("smile2")
+            Assert.Equal("/customUI/images/smile.png", PackUriHelper.ResolvePartUri(rel.SourceUri, rel.TargetUri).OriginalString)
         End Using
     End Sub
 

@@ -169,6 +169,16 @@ Public Class DocumentWindowTests
         wnd.Close()
         Assert.True(wnd.IsDisposed)
         Assert.Equal(Ribbon, PartText(file))
+
+        ' A document with no file yet: Yes asks for a name, and cancelling that keeps it open.
+        wnd = ExplorerTests.Open(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".docx"))
+        AddPart(wnd, Ribbon)
+        UI.Answer(UI.Click("Yes"), UI.Click("Cancel"))
+        wnd.Close()
+        Assert.False(wnd.IsDisposed)
+        UI.Answer(UI.Click("No"))
+        wnd.Close()
+        Assert.True(wnd.IsDisposed)
     End Sub
 
     <Theory>
@@ -176,6 +186,7 @@ Public Class DocumentWindowTests
     <InlineData(False, "pptx", "potx", "PowerPoint", "application/vnd.openxmlformats-officedocument.presentationml.template.main+xml")>
     <InlineData(False, "xlsx", "xlsm", "Excel", "application/vnd.ms-excel.sheet.macroEnabled.main+xml")>
     <InlineData(True, "docm", "dotm", "Word", "application/vnd.ms-word.template.macroEnabledTemplate.main+xml")>
+    <InlineData(False, "DOCX", "dotx", "Word", "application/vnd.openxmlformats-officedocument.wordprocessingml.template.main+xml")>
     Public Sub J14_SaveAs_FormatsDialog_NewNameAndFormat_WindowReopenedOnIt(office As Boolean, ext As String, newExt As String, app As String, ct As String)
         Dim main As frmMain = UI.MainForm()
         Dim file As String = If(office, ExplorerTests.OfficeFile(), DocumentTests.NewFile(ext))

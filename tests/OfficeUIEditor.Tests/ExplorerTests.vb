@@ -309,6 +309,10 @@ Public Class ExplorerTests
         Dim media As ListViewItem = ex.lstImages.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "image1")
         media.Selected = True
         media.Focused = True
+        ' Moving on from a media image tells nothing; only Delete is refused.
+        Dim unused As Timer = UI.Answer(ok)
+        Key(ex.lstImages, Keys.Down)
+        unused.Stop()
         UI.Answer(ok)
         Key(ex.lstImages, Keys.Delete)
         Dim text As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")

@@ -153,6 +153,24 @@ Public Class OptionsTests
         Dim v As Version = GetType(frmMain).Assembly.GetName().Version
         Assert.Equal("http://www.ribbon-editor.example/index.php/RibbonEditor/Version/" & v.ToString(3), File.ReadAllLines(urls).Last())
 
+        ' A browser registered without quotes is found too, and closing still builds the jump list.
+        Dim key As String = "HKEY_CLASSES_ROOT\HTTP\shell\open\command"
+        Try
+            Microsoft.Win32.Registry.SetValue(key, "", command.Replace("""", ""))
+            File.Delete(urls)
+            main.miCheckForUpdates.PerformClick()
+            For i As Integer = 1 To 100
+                If File.Exists(urls) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(File.Exists(urls))
+            KeepingConfig(AddressOf main.Close)
+            Assert.True(main.IsDisposed)
+        Finally
+            Microsoft.Win32.Registry.SetValue(key, "", command)
+        End Try
+        main = UI.MainForm()
+
         Dim about As String = Nothing
         UI.Answer(Sub(f)
                       Dim a As frmAbout = CType(f, frmAbout)

@@ -6,9 +6,10 @@ Friend Module UI
 
     ''' <summary>
     ''' Answers, in order, the next modal windows that open: each answer gets the window once.
-    ''' The answers run from a timer inside the modal loop of the call under test.
+    ''' The answers run from a timer inside the modal loop of the call under test; stopping the
+    ''' timer returned drops the answers not given.
     ''' </summary>
-    Friend Sub Answer(ParamArray answers() As Action(Of Form))
+    Friend Function Answer(ParamArray answers() As Action(Of Form)) As Timer
         Dim queue As New Queue(Of Action(Of Form))(answers)
         Dim known As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim t As New Timer() With {.Interval = 150}
@@ -20,7 +21,8 @@ Friend Module UI
                                If queue.Count = 0 Then t.Stop() : t.Dispose()
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 
     ''' <summary>
     ''' An answer that clicks the dialog's button with this text ("Yes", "No", "OK", "Cancel").

@@ -162,39 +162,39 @@ Namespace Options
             Return
         End If
 
-        Dim xmlr As Xml.XmlTextReader = New Xml.XmlTextReader(My.Application.Info.DirectoryPath & "\config.autocomplete.xml")
-        With xmlr
-            ' Stops the reader from resolving external resources such as a DTD referenced by the
-            ' file.
-            .XmlResolver = Nothing
-            Do While xmlr.Read
-                Select Case xmlr.NodeType
-                    Case Xml.XmlNodeType.Element
-                        ' ReadString returns the element's text up to its first child element.
-                        ' Trim strips only the outer whitespace, then line breaks are dropped
-                        ' without a replacement, so indentation inside the text stays. For
-                        ' example, "a\r\n   b" becomes "a   b", but "a\r\nb" becomes "ab". Each
-                        ' line must therefore end or begin with the list separator. Element names
-                        ' are matched case-sensitively, including "imageMso".
-                        If xmlr.Name = "elements" Then _Elements = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "attributes" Then _Attributes = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "elements2010" Then _Elements2010 = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "attributes2010" Then _Attributes2010 = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "imageMso" Then _imageMso = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "namingconventions" Then _NamingConvention = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "exceltabs" Then _ExcelTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "excelcontextualtabs" Then _ExcelContextualTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "excelgroups" Then _ExcelGroups = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "wordtabs" Then _WordTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "wordcontextualtabs" Then _WordContextualTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "wordgroups" Then _WordGroups = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "powerpointtabs" Then _PowerPointTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "powerpointcontextualtabs" Then _PowerPointContextualTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        If xmlr.Name = "powerpointgroups" Then _PowerPointGroups = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
-                End Select
-            Loop
-            xmlr.Close()
-        End With
+        Using xmlr As Xml.XmlTextReader = New Xml.XmlTextReader(My.Application.Info.DirectoryPath & "\config.autocomplete.xml")
+            With xmlr
+                ' Stops the reader from resolving external resources such as a DTD referenced by the
+                ' file.
+                .XmlResolver = Nothing
+                Do While xmlr.Read
+                    Select Case xmlr.NodeType
+                        Case Xml.XmlNodeType.Element
+                            ' ReadString returns the element's text up to its first child element.
+                            ' Trim strips only the outer whitespace, then line breaks are dropped
+                            ' without a replacement, so indentation inside the text stays. For
+                            ' example, "a\r\n   b" becomes "a   b", but "a\r\nb" becomes "ab". Each
+                            ' line must therefore end or begin with the list separator. Element names
+                            ' are matched case-sensitively, including "imageMso".
+                            If xmlr.Name = "elements" Then _Elements = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "attributes" Then _Attributes = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "elements2010" Then _Elements2010 = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "attributes2010" Then _Attributes2010 = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "imageMso" Then _imageMso = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "namingconventions" Then _NamingConvention = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "exceltabs" Then _ExcelTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "excelcontextualtabs" Then _ExcelContextualTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "excelgroups" Then _ExcelGroups = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "wordtabs" Then _WordTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "wordcontextualtabs" Then _WordContextualTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "wordgroups" Then _WordGroups = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "powerpointtabs" Then _PowerPointTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "powerpointcontextualtabs" Then _PowerPointContextualTabs = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xmlr.Name = "powerpointgroups" Then _PowerPointGroups = xmlr.ReadString().Trim.Replace(vbCr, "").Replace(vbLf, "")
+                    End Select
+                Loop
+            End With
+        End Using
 
     End Sub
 

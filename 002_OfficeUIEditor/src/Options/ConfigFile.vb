@@ -290,103 +290,102 @@ Namespace Options
         ' Must run before the reader is constructed, because opening a missing file throws.
         If Not System.IO.File.Exists(ConfigFilePath) Then SetDefaultValues()
 
-        Dim xmlr As Xml.XmlTextReader = New Xml.XmlTextReader(ConfigFilePath)
-        With xmlr
+        Using xmlr As Xml.XmlTextReader = New Xml.XmlTextReader(ConfigFilePath)
+            With xmlr
 
-            ' Stops the reader from resolving external resources such as a DTD referenced by the
-            ' file.
-            .XmlResolver = Nothing
+                ' Stops the reader from resolving external resources such as a DTD referenced by the
+                ' file.
+                .XmlResolver = Nothing
 
-            Do While xmlr.Read
-                Select Case xmlr.NodeType
-                    Case Xml.XmlNodeType.Element
-                        ' Only elements that carry attributes are examined. Elements are matched
-                        ' by name alone, case-sensitively, wherever they sit in the document, so
-                        ' the Editor and root wrappers written by Write are never checked.
-                        If xmlr.AttributeCount > 0 Then
-                            If xmlr.Name = "Caret" Then
-                                ' Each block leaves the reader on the element's last attribute, so
-                                ' the later Name checks compare against an attribute name. That
-                                ' holds only while no attribute shares a name with one of these
-                                ' elements. Unknown attributes are skipped.
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        ' A value that is not a whole number throws an
-                                        ' InvalidCastException out of Read.
-                                        Case "blinkrate" : _CaretBlinkRate = CInt(xmlr.Value)
-                                        Case "width" : _CaretWidth = CInt(xmlr.Value)
-                                        ' Accepts the member name that Write stores, and also a
-                                        ' numeric string; an unknown name throws. The CInt result
-                                        ' is converted back to the enum type on assignment.
-                                        Case "style" : _CaretStyle = CInt(System.Enum.Parse(GetType(Global.ScintillaNet.CaretStyle), xmlr.Value))
-                                        ' CBool reads the "True"/"False" text that Write produces.
-                                        ' Any other text that is not a number throws.
-                                        Case "highlightline" : _CaretHighlightLine = CBool(xmlr.Value)
-                                    End Select
-                                Loop
+                Do While xmlr.Read
+                    Select Case xmlr.NodeType
+                        Case Xml.XmlNodeType.Element
+                            ' Only elements that carry attributes are examined. Elements are matched
+                            ' by name alone, case-sensitively, wherever they sit in the document, so
+                            ' the Editor and root wrappers written by Write are never checked.
+                            If xmlr.AttributeCount > 0 Then
+                                If xmlr.Name = "Caret" Then
+                                    ' Each block leaves the reader on the element's last attribute, so
+                                    ' the later Name checks compare against an attribute name. That
+                                    ' holds only while no attribute shares a name with one of these
+                                    ' elements. Unknown attributes are skipped.
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            ' A value that is not a whole number throws an
+                                            ' InvalidCastException out of Read.
+                                            Case "blinkrate" : _CaretBlinkRate = CInt(xmlr.Value)
+                                            Case "width" : _CaretWidth = CInt(xmlr.Value)
+                                            ' Accepts the member name that Write stores, and also a
+                                            ' numeric string; an unknown name throws. The CInt result
+                                            ' is converted back to the enum type on assignment.
+                                            Case "style" : _CaretStyle = CInt(System.Enum.Parse(GetType(Global.ScintillaNet.CaretStyle), xmlr.Value))
+                                            ' CBool reads the "True"/"False" text that Write produces.
+                                            ' Any other text that is not a number throws.
+                                            Case "highlightline" : _CaretHighlightLine = CBool(xmlr.Value)
+                                        End Select
+                                    Loop
+                                End If
+                                If xmlr.Name = "Folding" Then
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            Case "marker" : _FoldingMarker = CInt(System.Enum.Parse(GetType(Global.ScintillaNet.FoldMarkerScheme), xmlr.Value))
+                                        End Select
+                                    Loop
+                                End If
+                                If xmlr.Name = "Margins" Then
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            Case "linenumber" : _MarginLineNumbers = CInt(xmlr.Value)
+                                            Case "bookmarks" : _MarginBookmarks = CInt(xmlr.Value)
+                                            Case "folding" : _MarginFolding = CInt(xmlr.Value)
+                                        End Select
+                                    Loop
+                                End If
+                                If xmlr.Name = "Indentation" Then
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            Case "showguidelines" : _IndentationShowGuideLines = CBool(xmlr.Value)
+                                            Case "tabwidth" : _IndentationTabWidth = CInt(xmlr.Value)
+                                            Case "smartindent" : _IndentationEnableSmartIndent = CBool(xmlr.Value)
+                                        End Select
+                                    Loop
+                                End If
+                                If xmlr.Name = "Autocomplete" Then
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            Case "imageMso" : _AutoCompleteIncludeImageMso = CBool(xmlr.Value)
+                                            Case "namingconventions" : _AutoCompleteIncludeNamingConventions = CBool(xmlr.Value)
+                                            Case "customuiimages" : _AutoCompleteIncludeCustomUIImages = CBool(xmlr.Value)
+                                            Case "tabidmso" : _AutoCompleteIncludeTabIdMso = CBool(xmlr.Value)
+                                            Case "contextualtabidmso" : _AutoCompleteIncludeContextualTabIdMso = CBool(xmlr.Value)
+                                            Case "groupidmso" : _AutoCompleteIncludeGroupIdMso = CBool(xmlr.Value)
+                                        End Select
+                                    Loop
+                                End If
+                                If xmlr.Name = "Validation" Then
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            ' Stored as written, without checking it against any list
+                                            ' of modes.
+                                            Case "type" : _ValidationType = CStr(xmlr.Value)
+                                            Case "showvalidationmarkers" : _ShowValidationMarkers = CBool(xmlr.Value)
+                                        End Select
+                                    Loop
+                                End If
+                                If xmlr.Name = "Persistence" Then
+                                    Do While xmlr.MoveToNextAttribute()
+                                        Select Case xmlr.Name
+                                            Case "application" : _applicationPersistence = CBool(xmlr.Value)
+                                            Case "docking" : _dockingPersistence = CBool(xmlr.Value)
+                                        End Select
+                                    Loop
+                                End If
                             End If
-                            If xmlr.Name = "Folding" Then
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        Case "marker" : _FoldingMarker = CInt(System.Enum.Parse(GetType(Global.ScintillaNet.FoldMarkerScheme), xmlr.Value))
-                                    End Select
-                                Loop
-                            End If
-                            If xmlr.Name = "Margins" Then
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        Case "linenumber" : _MarginLineNumbers = CInt(xmlr.Value)
-                                        Case "bookmarks" : _MarginBookmarks = CInt(xmlr.Value)
-                                        Case "folding" : _MarginFolding = CInt(xmlr.Value)
-                                    End Select
-                                Loop
-                            End If
-                            If xmlr.Name = "Indentation" Then
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        Case "showguidelines" : _IndentationShowGuideLines = CBool(xmlr.Value)
-                                        Case "tabwidth" : _IndentationTabWidth = CInt(xmlr.Value)
-                                        Case "smartindent" : _IndentationEnableSmartIndent = CBool(xmlr.Value)
-                                    End Select
-                                Loop
-                            End If
-                            If xmlr.Name = "Autocomplete" Then
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        Case "imageMso" : _AutoCompleteIncludeImageMso = CBool(xmlr.Value)
-                                        Case "namingconventions" : _AutoCompleteIncludeNamingConventions = CBool(xmlr.Value)
-                                        Case "customuiimages" : _AutoCompleteIncludeCustomUIImages = CBool(xmlr.Value)
-                                        Case "tabidmso" : _AutoCompleteIncludeTabIdMso = CBool(xmlr.Value)
-                                        Case "contextualtabidmso" : _AutoCompleteIncludeContextualTabIdMso = CBool(xmlr.Value)
-                                        Case "groupidmso" : _AutoCompleteIncludeGroupIdMso = CBool(xmlr.Value)
-                                    End Select
-                                Loop
-                            End If
-                            If xmlr.Name = "Validation" Then
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        ' Stored as written, without checking it against any list
-                                        ' of modes.
-                                        Case "type" : _ValidationType = CStr(xmlr.Value)
-                                        Case "showvalidationmarkers" : _ShowValidationMarkers = CBool(xmlr.Value)
-                                    End Select
-                                Loop
-                            End If
-                            If xmlr.Name = "Persistence" Then
-                                Do While xmlr.MoveToNextAttribute()
-                                    Select Case xmlr.Name
-                                        Case "application" : _applicationPersistence = CBool(xmlr.Value)
-                                        Case "docking" : _dockingPersistence = CBool(xmlr.Value)
-                                    End Select
-                                Loop
-                            End If
-                        End If
-                End Select
-            Loop
+                    End Select
+                Loop
 
-            xmlr.Close()
-
-        End With
+            End With
+        End Using
 
         ' The recent-files count is never read from the XML. It always comes from application
         ' settings, which Write keeps in step.

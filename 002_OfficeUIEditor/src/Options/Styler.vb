@@ -73,78 +73,78 @@ Namespace Options
         Public Sub Read() Implements Actions.Read
             If Not IO.File.Exists(ConfigFilePath) Then SetDefaultValues()
 
-            Dim xReader As Xml.XmlTextReader = New Xml.XmlTextReader(ConfigFilePath)
-            ' Stops the reader from fetching external DTDs or entities named in the file.
-            xReader.XmlResolver = Nothing
-            Dim xNodeType As Xml.XmlNodeType
+            Using xReader As Xml.XmlTextReader = New Xml.XmlTextReader(ConfigFilePath)
+                ' Stops the reader from fetching external DTDs or entities named in the file.
+                xReader.XmlResolver = Nothing
+                Dim xNodeType As Xml.XmlNodeType
 
-            While xReader.Read
-                xNodeType = xReader.NodeType
-                ' Elements are matched by name only, wherever they sit in the tree; a later
-                ' element with the same name overrides an earlier one. Attributes absent from the
-                ' file keep the field's current value.
-                If xNodeType = Xml.XmlNodeType.Element AndAlso xReader.AttributeCount > 0 Then
+                While xReader.Read
+                    xNodeType = xReader.NodeType
+                    ' Elements are matched by name only, wherever they sit in the tree; a later
+                    ' element with the same name overrides an earlier one. Attributes absent from the
+                    ' file keep the field's current value.
+                    If xNodeType = Xml.XmlNodeType.Element AndAlso xReader.AttributeCount > 0 Then
 
-                    If xReader.Name = "Attribute" Then
-                        While xReader.MoveToNextAttribute
-                            Select Case xReader.Name
-                                Case "ForeColor" : AttributeStyle.ForeColor = _GetColor(xReader.Value)
-                                ' Write stores an unset background (Color.Empty) as an empty
-                                ' string; skipping it here keeps the current BackColor instead of
-                                ' parsing "".
-                                Case "BackColor" : If Not xReader.Value = "" Then AttributeStyle.BackColor = _GetColor(xReader.Value)
-                                Case "FontFamily" : AttributeStyle.FontFamily = xReader.Value
-                                Case "FontSize" : AttributeStyle.FontSize = xReader.Value
-                                ' The text "True" or "False" is converted to Boolean by VB; any
-                                ' other text raises an InvalidCastException.
-                                Case "FontBold" : AttributeStyle.FontBold = xReader.Value
-                                Case "FontItalic" : AttributeStyle.FontItalic = xReader.Value
-                                Case "FontUnderline" : AttributeStyle.FontUnderline = xReader.Value
-                            End Select
-                        End While
+                        If xReader.Name = "Attribute" Then
+                            While xReader.MoveToNextAttribute
+                                Select Case xReader.Name
+                                    Case "ForeColor" : AttributeStyle.ForeColor = _GetColor(xReader.Value)
+                                    ' Write stores an unset background (Color.Empty) as an empty
+                                    ' string; skipping it here keeps the current BackColor instead of
+                                    ' parsing "".
+                                    Case "BackColor" : If Not xReader.Value = "" Then AttributeStyle.BackColor = _GetColor(xReader.Value)
+                                    Case "FontFamily" : AttributeStyle.FontFamily = xReader.Value
+                                    Case "FontSize" : AttributeStyle.FontSize = xReader.Value
+                                    ' The text "True" or "False" is converted to Boolean by VB; any
+                                    ' other text raises an InvalidCastException.
+                                    Case "FontBold" : AttributeStyle.FontBold = xReader.Value
+                                    Case "FontItalic" : AttributeStyle.FontItalic = xReader.Value
+                                    Case "FontUnderline" : AttributeStyle.FontUnderline = xReader.Value
+                                End Select
+                            End While
+                        End If
+                        If xReader.Name = "Comment" Then
+                            While xReader.MoveToNextAttribute
+                                Select Case xReader.Name
+                                    Case "ForeColor" : CommentStyle.ForeColor = _GetColor(xReader.Value)
+                                    Case "BackColor" : If Not xReader.Value = "" Then CommentStyle.BackColor = _GetColor(xReader.Value)
+                                    Case "FontFamily" : CommentStyle.FontFamily = xReader.Value
+                                    Case "FontSize" : CommentStyle.FontSize = xReader.Value
+                                    Case "FontBold" : CommentStyle.FontBold = xReader.Value
+                                    Case "FontItalic" : CommentStyle.FontItalic = xReader.Value
+                                    Case "FontUnderline" : CommentStyle.FontUnderline = xReader.Value
+                                End Select
+                            End While
+                        End If
+                        If xReader.Name = "String" Then
+                            While xReader.MoveToNextAttribute
+                                Select Case xReader.Name
+                                    Case "ForeColor" : StringStyle.ForeColor = _GetColor(xReader.Value)
+                                    Case "BackColor" : If Not xReader.Value = "" Then StringStyle.BackColor = _GetColor(xReader.Value)
+                                    Case "FontFamily" : StringStyle.FontFamily = xReader.Value
+                                    Case "FontSize" : StringStyle.FontSize = xReader.Value
+                                    Case "FontBold" : StringStyle.FontBold = xReader.Value
+                                    Case "FontItalic" : StringStyle.FontItalic = xReader.Value
+                                    Case "FontUnderline" : StringStyle.FontUnderline = xReader.Value
+                                End Select
+                            End While
+                        End If
+                        If xReader.Name = "Tag" Then
+                            While xReader.MoveToNextAttribute
+                                Select Case xReader.Name
+                                    Case "ForeColor" : TagStyle.ForeColor = _GetColor(xReader.Value)
+                                    Case "BackColor" : If Not xReader.Value = "" Then TagStyle.BackColor = _GetColor(xReader.Value)
+                                    Case "FontFamily" : TagStyle.FontFamily = xReader.Value
+                                    Case "FontSize" : TagStyle.FontSize = xReader.Value
+                                    Case "FontBold" : TagStyle.FontBold = xReader.Value
+                                    Case "FontItalic" : TagStyle.FontItalic = xReader.Value
+                                    Case "FontUnderline" : TagStyle.FontUnderline = xReader.Value
+                                End Select
+                            End While
+                        End If
                     End If
-                    If xReader.Name = "Comment" Then
-                        While xReader.MoveToNextAttribute
-                            Select Case xReader.Name
-                                Case "ForeColor" : CommentStyle.ForeColor = _GetColor(xReader.Value)
-                                Case "BackColor" : If Not xReader.Value = "" Then CommentStyle.BackColor = _GetColor(xReader.Value)
-                                Case "FontFamily" : CommentStyle.FontFamily = xReader.Value
-                                Case "FontSize" : CommentStyle.FontSize = xReader.Value
-                                Case "FontBold" : CommentStyle.FontBold = xReader.Value
-                                Case "FontItalic" : CommentStyle.FontItalic = xReader.Value
-                                Case "FontUnderline" : CommentStyle.FontUnderline = xReader.Value
-                            End Select
-                        End While
-                    End If
-                    If xReader.Name = "String" Then
-                        While xReader.MoveToNextAttribute
-                            Select Case xReader.Name
-                                Case "ForeColor" : StringStyle.ForeColor = _GetColor(xReader.Value)
-                                Case "BackColor" : If Not xReader.Value = "" Then StringStyle.BackColor = _GetColor(xReader.Value)
-                                Case "FontFamily" : StringStyle.FontFamily = xReader.Value
-                                Case "FontSize" : StringStyle.FontSize = xReader.Value
-                                Case "FontBold" : StringStyle.FontBold = xReader.Value
-                                Case "FontItalic" : StringStyle.FontItalic = xReader.Value
-                                Case "FontUnderline" : StringStyle.FontUnderline = xReader.Value
-                            End Select
-                        End While
-                    End If
-                    If xReader.Name = "Tag" Then
-                        While xReader.MoveToNextAttribute
-                            Select Case xReader.Name
-                                Case "ForeColor" : TagStyle.ForeColor = _GetColor(xReader.Value)
-                                Case "BackColor" : If Not xReader.Value = "" Then TagStyle.BackColor = _GetColor(xReader.Value)
-                                Case "FontFamily" : TagStyle.FontFamily = xReader.Value
-                                Case "FontSize" : TagStyle.FontSize = xReader.Value
-                                Case "FontBold" : TagStyle.FontBold = xReader.Value
-                                Case "FontItalic" : TagStyle.FontItalic = xReader.Value
-                                Case "FontUnderline" : TagStyle.FontUnderline = xReader.Value
-                            End Select
-                        End While
-                    End If
-                End If
-            End While
-            xReader.Close()
+                End While
+            End Using
         End Sub
 
         Public Sub Refresh() Implements Actions.Refresh

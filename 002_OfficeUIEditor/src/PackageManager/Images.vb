@@ -152,6 +152,10 @@ Namespace PackageManager
                                 img.ImageType = ImageTypes.Media
                             End If
                             imageCollection.Add(img)
+                        Else
+                            ' A metafile is not listed, so it and its stream are released.
+                            imgElement.Dispose()
+                            imageToAdd.Close()
                         End If
                     End If
                 Next relMediaID
@@ -322,6 +326,10 @@ Namespace PackageManager
                                 ' as CustomUIParts for the tag to name the right part.
                                 img.PartType = CType(customUIPart.PartType, XMLParts)
                                 imageCollection.Add(img)
+                            Else
+                                ' A metafile is not listed, so it and its stream are released.
+                                imgElement.Dispose()
+                                imageToAdd.Close()
                             End If
                         End If
                     Next relMediaID
@@ -352,7 +360,11 @@ Namespace PackageManager
                             Dim imageToAdd As Stream = _
                                 m_Doc.Package.GetPart(imgPartUri).GetStream(FileMode.Open, _
                                                                             FileAccess.Read)
-                            Dim imgElement As Image = Image.FromStream(imageToAdd)
+                            ' The image is read from a copy of the part that stays open with it,
+                            ' since the part's stream is closed below.
+                            Dim imageBytes As New MemoryStream()
+                            imageToAdd.CopyTo(imageBytes)
+                            Dim imgElement As Image = Image.FromStream(imageBytes)
                             If imgElement.GetType().Name = "Metafile" Then
                                 ' convert wmf images to bitmaps
                                 Dim convertedImage As Image = New Bitmap(imgElement)
@@ -408,7 +420,10 @@ Namespace PackageManager
                             Dim imageToAdd As Stream = _
                                 m_Doc.Package.GetPart(imgPartUri).GetStream(FileMode.Open, _
                                                                             FileAccess.Read)
-                            Dim imgElement As Image = Image.FromStream(imageToAdd)
+                            ' As for media images, the image keeps a copy of the part as its stream.
+                            Dim imageBytes As New MemoryStream()
+                            imageToAdd.CopyTo(imageBytes)
+                            Dim imgElement As Image = Image.FromStream(imageBytes)
 
                             If imgElement.GetType().Name = "Bitmap" Then
                                 Dim img As New ImageContainer
@@ -455,7 +470,10 @@ Namespace PackageManager
                 imageToLoad = m_Doc.Package.GetPart(target).GetStream( _
                     FileMode.Open, FileAccess.Read)
 
-                img = Image.FromStream(imageToLoad)
+                ' The image is read from a copy of the part, which it keeps as its stream.
+                Dim imageBytes As New MemoryStream()
+                imageToLoad.CopyTo(imageBytes)
+                img = Image.FromStream(imageBytes)
 
                 ' close the stream to release the part
                 imageToLoad.Close()
@@ -639,8 +657,10 @@ Namespace PackageManager
                         customUIPart.ZipPart.DeleteRelationship(CurrentName)
 
                         ' Now update at package level as there 
-                        ' may be duplicate references
+                        ' may be duplicate references. The package's own relationship is copied,
+                        ' since its target is relative to the package root, not to the part.
                         If m_Doc.Package.RelationshipExists(CurrentName) Then
+                            relMediaID = m_Doc.Package.GetRelationship(CurrentName)
                             m_Doc.Package.CreateRelationship(relMediaID.TargetUri, _
                               relMediaID.TargetMode, _
                               relMediaID.RelationshipType, NewName)
@@ -791,30 +811,29 @@ Namespace PackageManager
             End Property
 
             Private Function _CreateSaveDialog() As SaveFileDialog
-                Using dialog As SaveFileDialog = New SaveFileDialog
-                    With dialog
-                        .Title = My.Resources.Resources.idsImagesExportDialogTitle
-                        .AddExtension = True
-                        .AutoUpgradeEnabled = True
+                Dim dialog As SaveFileDialog = New SaveFileDialog
+                With dialog
+                    .Title = My.Resources.Resources.idsImagesExportDialogTitle
+                    .AddExtension = True
+                    .AutoUpgradeEnabled = True
 
-                        ' The order of these filters must follow the ImageTypes values, or
-                        ' SaveDialog selects the wrong one.
-                        .Filter = My.Resources.Resources.idsFilterImageBmp & "|" & _
-                                            My.Resources.Resources.idsFilterImageGif & "|" & _
-                                            My.Resources.Resources.idsFilterImageIco & "|" & _
-                                            My.Resources.Resources.idsFilterImageJpeg & "|" & _
-                                            My.Resources.Resources.idsFilterImagePng & "|" & _
-                                            My.Resources.Resources.idsFilterImageWmf
+                    ' The order of these filters must follow the ImageTypes values, or
+                    ' SaveDialog selects the wrong one.
+                    .Filter = My.Resources.Resources.idsFilterImageBmp & "|" & _
+                                        My.Resources.Resources.idsFilterImageGif & "|" & _
+                                        My.Resources.Resources.idsFilterImageIco & "|" & _
+                                        My.Resources.Resources.idsFilterImageJpeg & "|" & _
+                                        My.Resources.Resources.idsFilterImagePng & "|" & _
+                                        My.Resources.Resources.idsFilterImageWmf
 
 
-                        .FilterIndex = 1
-                        .RestoreDirectory = True
-                        .AddExtension = True
-                        .AutoUpgradeEnabled = True
+                    .FilterIndex = 1
+                    .RestoreDirectory = True
+                    .AddExtension = True
+                    .AutoUpgradeEnabled = True
 
-                    End With
-                    Return dialog
-                End Using
+                End With
+                Return dialog
             End Function
 
             Public Function SaveDialog() As SaveFileDialog
@@ -847,28 +866,27 @@ Namespace PackageManager
             End Function
 
             Private Function _CreateOpenDialog() As OpenFileDialog
-                Using dialog As OpenFileDialog = New OpenFileDialog
-                    With dialog
-                        .Title = My.Resources.Resources.idsInsertImagesDialogTitle
-                        ' The open dialog puts the "all supported" filter first, so each format
-                        ' sits one place later here than its ImageTypes value.
-                        .Filter = My.Resources.Resources.idsFilterImagesAllSupported & "|" & _
-                          My.Resources.Resources.idsFilterImageBmp & "|" & _
-                          My.Resources.Resources.idsFilterImageGif & "|" & _
-                          My.Resources.Resources.idsFilterImageIco & "|" & _
-                          My.Resources.Resources.idsFilterImageJpeg & "|" & _
-                          My.Resources.Resources.idsFilterImagePng & "|" & _
-                          My.Resources.Resources.idsFilterImageWmf
+                Dim dialog As OpenFileDialog = New OpenFileDialog
+                With dialog
+                    .Title = My.Resources.Resources.idsInsertImagesDialogTitle
+                    ' The open dialog puts the "all supported" filter first, so each format
+                    ' sits one place later here than its ImageTypes value.
+                    .Filter = My.Resources.Resources.idsFilterImagesAllSupported & "|" & _
+                      My.Resources.Resources.idsFilterImageBmp & "|" & _
+                      My.Resources.Resources.idsFilterImageGif & "|" & _
+                      My.Resources.Resources.idsFilterImageIco & "|" & _
+                      My.Resources.Resources.idsFilterImageJpeg & "|" & _
+                      My.Resources.Resources.idsFilterImagePng & "|" & _
+                      My.Resources.Resources.idsFilterImageWmf
 
-                        .FilterIndex = 0
-                        .RestoreDirectory = True
-                        ' With Multiselect on, callers read FileNames to get every chosen file.
-                        .Multiselect = True
-                        .AddExtension = True
-                        .AutoUpgradeEnabled = True
-                    End With
-                    Return dialog
-                End Using
+                    .FilterIndex = 0
+                    .RestoreDirectory = True
+                    ' With Multiselect on, callers read FileNames to get every chosen file.
+                    .Multiselect = True
+                    .AddExtension = True
+                    .AutoUpgradeEnabled = True
+                End With
+                Return dialog
             End Function
 
             Public Function OpenDialog() As OpenFileDialog

@@ -81,7 +81,8 @@ Namespace PackageManager
 
         ''' <summary>
         ''' Text properties come back as stored. Date properties are formatted by CStr under the
-        ''' current culture, which is the same form SetProperty's CDate accepts.
+        ''' current culture, which is the same form SetProperty's CDate accepts; an unset date
+        ''' returns Nothing.
         ''' </summary>
         Public Function GetProperty(ByVal eType As eProperties) As String
             Select Case eType
@@ -92,7 +93,7 @@ Namespace PackageManager
                 Case eProperties.ContentType
                     Return m_Doc.Package.PackageProperties.ContentType
                 Case eProperties.Created
-                    Return CStr(CDate(m_Doc.Package.PackageProperties.Created))
+                    Return If(m_Doc.Package.PackageProperties.Created.HasValue, CStr(CDate(m_Doc.Package.PackageProperties.Created)), Nothing)
                 Case eProperties.Creator
                     Return m_Doc.Package.PackageProperties.Creator
                 Case eProperties.Description
@@ -106,9 +107,9 @@ Namespace PackageManager
                 Case eProperties.LastModifiedBy
                     Return m_Doc.Package.PackageProperties.LastModifiedBy
                 Case eProperties.LastPrinted
-                    Return CStr(CDate(m_Doc.Package.PackageProperties.LastPrinted))
+                    Return If(m_Doc.Package.PackageProperties.LastPrinted.HasValue, CStr(CDate(m_Doc.Package.PackageProperties.LastPrinted)), Nothing)
                 Case eProperties.Modified
-                    Return CStr(CDate(m_Doc.Package.PackageProperties.Modified))
+                    Return If(m_Doc.Package.PackageProperties.Modified.HasValue, CStr(CDate(m_Doc.Package.PackageProperties.Modified)), Nothing)
                 Case eProperties.Revision
                     Return m_Doc.Package.PackageProperties.Revision
                 Case eProperties.Subject

@@ -95,108 +95,107 @@ Namespace Options.File
             End If
 
             ' With no resolver, external DTDs and entities named in the file are not fetched.
-            Dim xml_doc As XmlReader = New XmlTextReader(Me.ConfigFilePath) With {.XmlResolver = Nothing}
+            Using xml_doc As XmlReader = New XmlTextReader(Me.ConfigFilePath) With {.XmlResolver = Nothing}
 
-            Do While (xml_doc.Read())
-                Dim xnode As XmlNodeType = xml_doc.NodeType
+                Do While (xml_doc.Read())
+                    Dim xnode As XmlNodeType = xml_doc.NodeType
 
-                ' Element names are matched case-sensitively and must match the names used in
-                ' Write. The root and "Editor" elements carry no attributes and are skipped here.
-                If (xnode = XmlNodeType.Element) AndAlso (xml_doc.AttributeCount > 0) Then
+                    ' Element names are matched case-sensitively and must match the names used in
+                    ' Write. The root and "Editor" elements carry no attributes and are skipped here.
+                    If (xnode = XmlNodeType.Element) AndAlso (xml_doc.AttributeCount > 0) Then
 
-                    ' After an attribute loop the reader sits on the last attribute. The following
-                    ' name checks in the same pass then compare attribute names, so each element
-                    ' is handled by one block only. The next Read moves on to the next node.
-                    If xml_doc.Name = "Caret" Then
-                        Do While xml_doc.MoveToNextAttribute()
-                            Select Case xml_doc.Name
-                                Case "blinkrate"
-                                    ' The attribute text goes through implicit string conversion.
-                                    ' For example, "530" becomes 530 and "True" becomes True. Text
-                                    ' that cannot convert throws an InvalidCastException.
-                                    Me._CaretBlinkRate = xml_doc.Value
-                                Case "width"
-                                    Me._CaretWidth = xml_doc.Value
-                                Case "style"
-                                    ' Enum.Parse is case-sensitive here and throws
-                                    ' ArgumentException for a name that is not a member of
-                                    ' CaretStyle. Write stores the member name, not the number.
-                                    Me._CaretStyle = System.Enum.Parse(GetType(ScintillaNet.CaretStyle), xml_doc.Value)
-                                Case "highlightline"
-                                    Me._CaretHighlightLine = xml_doc.Value
-                            End Select
-                        Loop
+                        ' After an attribute loop the reader sits on the last attribute. The following
+                        ' name checks in the same pass then compare attribute names, so each element
+                        ' is handled by one block only. The next Read moves on to the next node.
+                        If xml_doc.Name = "Caret" Then
+                            Do While xml_doc.MoveToNextAttribute()
+                                Select Case xml_doc.Name
+                                    Case "blinkrate"
+                                        ' The attribute text goes through implicit string conversion.
+                                        ' For example, "530" becomes 530 and "True" becomes True. Text
+                                        ' that cannot convert throws an InvalidCastException.
+                                        Me._CaretBlinkRate = xml_doc.Value
+                                    Case "width"
+                                        Me._CaretWidth = xml_doc.Value
+                                    Case "style"
+                                        ' Enum.Parse is case-sensitive here and throws
+                                        ' ArgumentException for a name that is not a member of
+                                        ' CaretStyle. Write stores the member name, not the number.
+                                        Me._CaretStyle = System.Enum.Parse(GetType(ScintillaNet.CaretStyle), xml_doc.Value)
+                                    Case "highlightline"
+                                        Me._CaretHighlightLine = xml_doc.Value
+                                End Select
+                            Loop
+                        End If
+
+                        If xml_doc.Name = "Folding" Then
+                            Do While xml_doc.MoveToNextAttribute()
+                                Select Case xml_doc.Name
+                                    Case "marker"
+                                        Me._FoldingMarker = System.Enum.Parse(GetType(ScintillaNet.FoldMarkerScheme), xml_doc.Value)
+                                End Select
+                            Loop
+                        End If
+
+                        If xml_doc.Name = "Margins" Then
+                            Do While xml_doc.MoveToNextAttribute()
+                                Select Case xml_doc.Name
+                                    Case "linenumber"
+                                        Me._MarginLineNumbers = xml_doc.Value
+                                    Case "bookmarks"
+                                        Me._MarginBookmarks = xml_doc.Value
+                                    Case "folding"
+                                        Me._MarginFolding = xml_doc.Value
+                                End Select
+                            Loop
+                        End If
+
+                        If xml_doc.Name = "Indentation" Then
+                            Do While xml_doc.MoveToNextAttribute()
+                                Select Case xml_doc.Name
+                                    Case "showguidelines"
+                                        Me._IndentationShowGuideLines = xml_doc.Value
+                                    Case "tabwidth"
+                                        Me._IndentationTabWidth = xml_doc.Value
+                                    Case "smartindent"
+                                        Me._IndentationEnableSmartIndent = xml_doc.Value
+                                End Select
+                            Loop
+                        End If
+
+                        If xml_doc.Name = "Autocomplete" Then
+                            Do While xml_doc.MoveToNextAttribute()
+                                Select Case xml_doc.Name
+                                    Case "imageMso"
+                                        Me._AutoCompleteIncludeImageMso = xml_doc.Value
+                                    Case "namingconventions"
+                                        Me._AutoCompleteIncludeNamingConventions = xml_doc.Value
+                                    Case "customuiimages"
+                                        Me._AutoCompleteIncludeCustomUIImages = xml_doc.Value
+                                    Case "tabidmso"
+                                        Me._AutoCompleteIncludeTabIdMso = xml_doc.Value
+                                    Case "contextualtabidmso"
+                                        Me._AutoCompleteIncludeContextualTabIdMso = xml_doc.Value
+                                    Case "groupidmso"
+                                        Me._AutoCompleteIncludeGroupIdMso = xml_doc.Value
+                                End Select
+                            Loop
+                        End If
+
+                        If xml_doc.Name = "Validation" Then
+                            Do While xml_doc.MoveToNextAttribute()
+                                Select Case xml_doc.Name
+                                    Case "type"
+                                        Me._ValidationType = xml_doc.Value
+                                    Case "showvalidationmarkers"
+                                        Me._ShowValidationMarkers = xml_doc.Value
+                                End Select
+                            Loop
+                        End If
+
                     End If
-
-                    If xml_doc.Name = "Folding" Then
-                        Do While xml_doc.MoveToNextAttribute()
-                            Select Case xml_doc.Name
-                                Case "marker"
-                                    Me._FoldingMarker = System.Enum.Parse(GetType(ScintillaNet.FoldMarkerScheme), xml_doc.Value)
-                            End Select
-                        Loop
-                    End If
-
-                    If xml_doc.Name = "Margins" Then
-                        Do While xml_doc.MoveToNextAttribute()
-                            Select Case xml_doc.Name
-                                Case "linenumber"
-                                    Me._MarginLineNumbers = xml_doc.Value
-                                Case "bookmarks"
-                                    Me._MarginBookmarks = xml_doc.Value
-                                Case "folding"
-                                    Me._MarginFolding = xml_doc.Value
-                            End Select
-                        Loop
-                    End If
-
-                    If xml_doc.Name = "Indentation" Then
-                        Do While xml_doc.MoveToNextAttribute()
-                            Select Case xml_doc.Name
-                                Case "showguidelines"
-                                    Me._IndentationShowGuideLines = xml_doc.Value
-                                Case "tabwidth"
-                                    Me._IndentationTabWidth = xml_doc.Value
-                                Case "smartindent"
-                                    Me._IndentationEnableSmartIndent = xml_doc.Value
-                            End Select
-                        Loop
-                    End If
-
-                    If xml_doc.Name = "Autocomplete" Then
-                        Do While xml_doc.MoveToNextAttribute()
-                            Select Case xml_doc.Name
-                                Case "imageMso"
-                                    Me._AutoCompleteIncludeImageMso = xml_doc.Value
-                                Case "namingconventions"
-                                    Me._AutoCompleteIncludeNamingConventions = xml_doc.Value
-                                Case "customuiimages"
-                                    Me._AutoCompleteIncludeCustomUIImages = xml_doc.Value
-                                Case "tabidmso"
-                                    Me._AutoCompleteIncludeTabIdMso = xml_doc.Value
-                                Case "contextualtabidmso"
-                                    Me._AutoCompleteIncludeContextualTabIdMso = xml_doc.Value
-                                Case "groupidmso"
-                                    Me._AutoCompleteIncludeGroupIdMso = xml_doc.Value
-                            End Select
-                        Loop
-                    End If
-
-                    If xml_doc.Name = "Validation" Then
-                        Do While xml_doc.MoveToNextAttribute()
-                            Select Case xml_doc.Name
-                                Case "type"
-                                    Me._ValidationType = xml_doc.Value
-                                Case "showvalidationmarkers"
-                                    Me._ShowValidationMarkers = xml_doc.Value
-                            End Select
-                        Loop
-                    End If
-
-                End If
-            Loop
-
-            xml_doc.Close()
+                Loop
+            End Using
 
         End Sub
 
@@ -320,87 +319,86 @@ Namespace Options.File
             ' Check if file exists
             If System.IO.File.Exists(Me.ConfigFilePath) Then
 
-                Dim xml_doc As XmlReader = New XmlTextReader(Me.ConfigFilePath) With {.XmlResolver = Nothing}
+                Using xml_doc As XmlReader = New XmlTextReader(Me.ConfigFilePath) With {.XmlResolver = Nothing}
 
-                Do While (xml_doc.Read())
+                    Do While (xml_doc.Read())
 
-                    Dim xnode As XmlNodeType = xml_doc.NodeType
+                        Dim xnode As XmlNodeType = xml_doc.NodeType
 
-                    ' Element names are matched case-sensitively. All are lowercase except
-                    ' "imageMso".
-                    If (xnode = XmlNodeType.Element) Then
+                        ' Element names are matched case-sensitively. All are lowercase except
+                        ' "imageMso".
+                        If (xnode = XmlNodeType.Element) Then
 
-                        If xml_doc.Name = "elements" Then
-                            ' ReadString returns the element's text, and outer whitespace is
-                            ' trimmed. Line breaks inside the text are then removed, not replaced.
-                            ' For example, "a b\r\n c" becomes "a b c", but "a\r\nb" becomes "ab",
-                            ' so words split across lines must keep a separator on the line.
-                            Me._Elements = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            If xml_doc.Name = "elements" Then
+                                ' ReadString returns the element's text, and outer whitespace is
+                                ' trimmed. Line breaks inside the text are then removed, not replaced.
+                                ' For example, "a b\r\n c" becomes "a b c", but "a\r\nb" becomes "ab",
+                                ' so words split across lines must keep a separator on the line.
+                                Me._Elements = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "attributes" Then
+                                Me._Attributes = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "elements2010" Then
+                                Me._Elements2010 = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "attributes2010" Then
+                                Me._Attributes2010 = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "imageMso" Then
+                                ' VB names are case-insensitive, so _imageMso is the backing field of
+                                ' ImageMso.
+                                Me._imageMso = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "namingconventions" Then
+                                Me._NamingConvention = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "exceltabs" Then
+                                Me._ExcelTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "excelcontextualtabs" Then
+                                Me._ExcelContextualTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "excelgroups" Then
+                                Me._ExcelGroups = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "wordtabs" Then
+                                Me._WordTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "wordcontextualtabs" Then
+                                Me._WordContextualTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "wordgroups" Then
+                                Me._WordGroups = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "powerpointtabs" Then
+                                Me._PowerPointTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "powerpointcontextualtabs" Then
+                                Me._PowerPointContextualTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
+                            If xml_doc.Name = "powerpointgroups" Then
+                                Me._PowerPointGroups = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
+                            End If
+
                         End If
 
-                        If xml_doc.Name = "attributes" Then
-                            Me._Attributes = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "elements2010" Then
-                            Me._Elements2010 = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "attributes2010" Then
-                            Me._Attributes2010 = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "imageMso" Then
-                            ' VB names are case-insensitive, so _imageMso is the backing field of
-                            ' ImageMso.
-                            Me._imageMso = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "namingconventions" Then
-                            Me._NamingConvention = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "exceltabs" Then
-                            Me._ExcelTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "excelcontextualtabs" Then
-                            Me._ExcelContextualTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "excelgroups" Then
-                            Me._ExcelGroups = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "wordtabs" Then
-                            Me._WordTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "wordcontextualtabs" Then
-                            Me._WordContextualTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "wordgroups" Then
-                            Me._WordGroups = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "powerpointtabs" Then
-                            Me._PowerPointTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "powerpointcontextualtabs" Then
-                            Me._PowerPointContextualTabs = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                        If xml_doc.Name = "powerpointgroups" Then
-                            Me._PowerPointGroups = xml_doc.ReadString.Trim.Replace(vbCr, "").Replace(vbLf, "")
-                        End If
-
-                    End If
-
-                Loop
-
-                xml_doc.Close()
+                    Loop
+                End Using
 
             Else
                 MessageBox.Show("The file 'config.autocomplete.xml' is missing.")

@@ -37,28 +37,28 @@ Namespace Options.File
             Public Sub Read()
                 If System.IO.File.Exists(_ConfigFile) Then
                     ' With no resolver, no external DTD or entity is fetched while parsing.
-                    Dim reader As Xml.XmlReader = New Xml.XmlTextReader(_ConfigFile) With {.XmlResolver = Nothing}
-                    Do While reader.Read
-                        Select Case reader.NodeType
-                            Case Xml.XmlNodeType.Element
-                                If reader.AttributeCount > 0 Then
+                    Using reader As Xml.XmlReader = New Xml.XmlTextReader(_ConfigFile) With {.XmlResolver = Nothing}
+                        Do While reader.Read
+                            Select Case reader.NodeType
+                                Case Xml.XmlNodeType.Element
+                                    If reader.AttributeCount > 0 Then
 
-                                    If reader.Name = "File" Then
+                                        If reader.Name = "File" Then
 
-                                        Do While reader.MoveToNextAttribute()
-                                            Select Case reader.Name
-                                                Case "name"
-                                                    _RecentFilesList.Add(reader.Value)
+                                            Do While reader.MoveToNextAttribute()
+                                                Select Case reader.Name
+                                                    Case "name"
+                                                        _RecentFilesList.Add(reader.Value)
 
-                                            End Select
-                                        Loop
+                                                End Select
+                                            Loop
 
+                                        End If
                                     End If
-                                End If
 
-                        End Select
-                    Loop
-                    reader.Close()
+                            End Select
+                        Loop
+                    End Using
                 End If
             End Sub
 
@@ -141,44 +141,44 @@ Namespace Options.File
                 SetDefaultValues()
             End If
 
-            Dim reader As Xml.XmlReader = New Xml.XmlTextReader(ConfigFilePath) With {.XmlResolver = Nothing}
-            Do While reader.Read
-                Select Case reader.NodeType
-                    Case Xml.XmlNodeType.Element
-                        If reader.AttributeCount > 0 Then
+            Using reader As Xml.XmlReader = New Xml.XmlTextReader(ConfigFilePath) With {.XmlResolver = Nothing}
+                Do While reader.Read
+                    Select Case reader.NodeType
+                        Case Xml.XmlNodeType.Element
+                            If reader.AttributeCount > 0 Then
 
-                            If reader.Name = "Persistence" Then
+                                If reader.Name = "Persistence" Then
 
-                                Do While reader.MoveToNextAttribute()
-                                    Select Case reader.Name
-                                        Case "application"
-                                            ' Write stores these as True/False text; any value
-                                            ' CBool cannot convert throws and ends the read.
-                                            _applicationPersistence = CBool(reader.Value)
-                                        Case "docking"
-                                            _dockingPersistence = CBool(reader.Value)
+                                    Do While reader.MoveToNextAttribute()
+                                        Select Case reader.Name
+                                            Case "application"
+                                                ' Write stores these as True/False text; any value
+                                                ' CBool cannot convert throws and ends the read.
+                                                _applicationPersistence = CBool(reader.Value)
+                                            Case "docking"
+                                                _dockingPersistence = CBool(reader.Value)
 
-                                    End Select
-                                Loop
+                                        End Select
+                                    Loop
 
+                                End If
+                                If reader.Name = "RecentFiles" Then
+
+                                    Do While reader.MoveToNextAttribute()
+                                        Select Case reader.Name
+                                            Case "filesAllowed"
+                                                ' Write keeps this many of the newest recent files.
+                                                _RecentFilesAllowed = CInt(reader.Value)
+
+                                        End Select
+                                    Loop
+
+                                End If
                             End If
-                            If reader.Name = "RecentFiles" Then
 
-                                Do While reader.MoveToNextAttribute()
-                                    Select Case reader.Name
-                                        Case "filesAllowed"
-                                            ' Write keeps this many of the newest recent files.
-                                            _RecentFilesAllowed = CInt(reader.Value)
-
-                                    End Select
-                                Loop
-
-                            End If
-                        End If
-
-                End Select
-            Loop
-            reader.Close()
+                    End Select
+                Loop
+            End Using
             ' Opens the same file a second time to load the File entries.
             RecentFiles.Read()
 

@@ -193,141 +193,142 @@ Namespace Options.File
             ' Define XmlTextReader
 
             _XmlRead = New XmlTextReader(Me.ConfigFilePath) With {.XmlResolver = Nothing}
+            Using _XmlRead
 
-            While (_XmlRead.Read())
+                While (_XmlRead.Read())
 
-                Select Case _XmlRead.NodeType
+                    Select Case _XmlRead.NodeType
 
-                    Case Xml.XmlNodeType.Element
+                        Case Xml.XmlNodeType.Element
 
-                        ' The wrapper elements OfficeRibbonEditor, Editor and Syntax carry no
-                        ' attributes, so they are passed over here.
-                        If _XmlRead.AttributeCount > 0 Then
+                            ' The wrapper elements OfficeRibbonEditor, Editor and Syntax carry no
+                            ' attributes, so they are passed over here.
+                            If _XmlRead.AttributeCount > 0 Then
 
-                            ' --------------------------------------
-                            ' Attribute style
-                            ' --------------------------------------
-                            If _XmlRead.Name = "Attribute" Then
+                                ' --------------------------------------
+                                ' Attribute style
+                                ' --------------------------------------
+                                If _XmlRead.Name = "Attribute" Then
 
-                                ' After this loop the reader sits on the element's last attribute.
-                                ' The later name checks in this pass therefore see an attribute
-                                ' name and do not match again.
-                                While _XmlRead.MoveToNextAttribute
+                                    ' After this loop the reader sits on the element's last attribute.
+                                    ' The later name checks in this pass therefore see an attribute
+                                    ' name and do not match again.
+                                    While _XmlRead.MoveToNextAttribute
 
-                                    Select Case _XmlRead.Name
+                                        Select Case _XmlRead.Name
 
-                                        Case "ForeColor" : Me.AttributeStyle.ForeColor = Me._GetColor(_XmlRead.Value)
-                                        Case "BackColor"
-                                            ' An empty BackColor keeps the current colour.
-                                            ' ForeColor has no such check and always goes through
-                                            ' _GetColor.
-                                            If Not _XmlRead.Value = "" Then Me.AttributeStyle.BackColor = Me._GetColor(_XmlRead.Value)
+                                            Case "ForeColor" : Me.AttributeStyle.ForeColor = Me._GetColor(_XmlRead.Value)
+                                            Case "BackColor"
+                                                ' An empty BackColor keeps the current colour.
+                                                ' ForeColor has no such check and always goes through
+                                                ' _GetColor.
+                                                If Not _XmlRead.Value = "" Then Me.AttributeStyle.BackColor = Me._GetColor(_XmlRead.Value)
 
-                                        Case "FontFamily" : Me.AttributeStyle.FontFamily = _XmlRead.Value
-                                        Case "FontSize" : Me.AttributeStyle.FontSize = _XmlRead.Value
+                                            Case "FontFamily" : Me.AttributeStyle.FontFamily = _XmlRead.Value
+                                            Case "FontSize" : Me.AttributeStyle.FontSize = _XmlRead.Value
 
-                                        ' CType accepts "True" and "False", as Write produces
-                                        ' them. Any other text throws InvalidCastException, which
-                                        ' Read does not catch.
-                                        Case "FontBold" : Me.AttributeStyle.FontBold = CType(_XmlRead.Value, Boolean)
-                                        Case "FontItalic" : Me.AttributeStyle.FontItalic = CType(_XmlRead.Value, Boolean)
-                                        Case "FontUnderline" : Me.AttributeStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
+                                            ' CType accepts "True" and "False", as Write produces
+                                            ' them. Any other text throws InvalidCastException, which
+                                            ' Read does not catch.
+                                            Case "FontBold" : Me.AttributeStyle.FontBold = CType(_XmlRead.Value, Boolean)
+                                            Case "FontItalic" : Me.AttributeStyle.FontItalic = CType(_XmlRead.Value, Boolean)
+                                            Case "FontUnderline" : Me.AttributeStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
 
-                                    End Select
+                                        End Select
 
-                                End While
+                                    End While
+
+                                End If
+
+                                ' --------------------------------------
+                                ' Comment style
+                                ' --------------------------------------
+                                If _XmlRead.Name = "Comment" Then
+
+                                    ' Same attribute rules as the Attribute element above.
+                                    While _XmlRead.MoveToNextAttribute
+
+                                        Select Case _XmlRead.Name
+
+                                            Case "ForeColor" : Me.CommentStyle.ForeColor = Me._GetColor(_XmlRead.Value)
+                                            Case "BackColor"
+                                                If Not _XmlRead.Value = "" Then Me.CommentStyle.BackColor = Me._GetColor(_XmlRead.Value)
+
+                                            Case "FontFamily" : Me.CommentStyle.FontFamily = _XmlRead.Value
+                                            Case "FontSize" : Me.CommentStyle.FontSize = _XmlRead.Value
+
+                                            Case "FontBold" : Me.CommentStyle.FontBold = CType(_XmlRead.Value, Boolean)
+                                            Case "FontItalic" : Me.CommentStyle.FontItalic = CType(_XmlRead.Value, Boolean)
+                                            Case "FontUnderline" : Me.CommentStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
+
+                                        End Select
+
+                                    End While
+
+                                End If
+
+                                ' --------------------------------------
+                                ' String style
+                                ' --------------------------------------
+                                If _XmlRead.Name = "String" Then
+
+                                    ' Same attribute rules as the Attribute element above.
+                                    While _XmlRead.MoveToNextAttribute
+
+                                        Select Case _XmlRead.Name
+
+                                            Case "ForeColor" : Me.StringStyle.ForeColor = Me._GetColor(_XmlRead.Value)
+                                            Case "BackColor"
+                                                If Not _XmlRead.Value = "" Then Me.StringStyle.BackColor = Me._GetColor(_XmlRead.Value)
+
+                                            Case "FontFamily" : Me.StringStyle.FontFamily = _XmlRead.Value
+                                            Case "FontSize" : Me.StringStyle.FontSize = _XmlRead.Value
+
+                                            Case "FontBold" : Me.StringStyle.FontBold = CType(_XmlRead.Value, Boolean)
+                                            Case "FontItalic" : Me.StringStyle.FontItalic = CType(_XmlRead.Value, Boolean)
+                                            Case "FontUnderline" : Me.StringStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
+
+                                        End Select
+
+                                    End While
+
+                                End If
+
+                                ' --------------------------------------
+                                ' Tag style
+                                ' --------------------------------------
+                                If _XmlRead.Name = "Tag" Then
+
+                                    ' Same attribute rules as the Attribute element above.
+                                    While _XmlRead.MoveToNextAttribute
+
+                                        Select Case _XmlRead.Name
+
+                                            Case "ForeColor" : Me.TagStyle.ForeColor = Me._GetColor(_XmlRead.Value)
+                                            Case "BackColor"
+                                                If Not _XmlRead.Value = "" Then Me.TagStyle.BackColor = Me._GetColor(_XmlRead.Value)
+
+                                            Case "FontFamily" : Me.TagStyle.FontFamily = _XmlRead.Value
+                                            Case "FontSize" : Me.TagStyle.FontSize = _XmlRead.Value
+
+                                            Case "FontBold" : Me.TagStyle.FontBold = CType(_XmlRead.Value, Boolean)
+                                            Case "FontItalic" : Me.TagStyle.FontItalic = CType(_XmlRead.Value, Boolean)
+                                            Case "FontUnderline" : Me.TagStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
+
+                                        End Select
+
+                                    End While
+
+                                End If
 
                             End If
 
-                            ' --------------------------------------
-                            ' Comment style
-                            ' --------------------------------------
-                            If _XmlRead.Name = "Comment" Then
+                    End Select
 
-                                ' Same attribute rules as the Attribute element above.
-                                While _XmlRead.MoveToNextAttribute
+                End While
 
-                                    Select Case _XmlRead.Name
-
-                                        Case "ForeColor" : Me.CommentStyle.ForeColor = Me._GetColor(_XmlRead.Value)
-                                        Case "BackColor"
-                                            If Not _XmlRead.Value = "" Then Me.CommentStyle.BackColor = Me._GetColor(_XmlRead.Value)
-
-                                        Case "FontFamily" : Me.CommentStyle.FontFamily = _XmlRead.Value
-                                        Case "FontSize" : Me.CommentStyle.FontSize = _XmlRead.Value
-
-                                        Case "FontBold" : Me.CommentStyle.FontBold = CType(_XmlRead.Value, Boolean)
-                                        Case "FontItalic" : Me.CommentStyle.FontItalic = CType(_XmlRead.Value, Boolean)
-                                        Case "FontUnderline" : Me.CommentStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
-
-                                    End Select
-
-                                End While
-
-                            End If
-
-                            ' --------------------------------------
-                            ' String style
-                            ' --------------------------------------
-                            If _XmlRead.Name = "String" Then
-
-                                ' Same attribute rules as the Attribute element above.
-                                While _XmlRead.MoveToNextAttribute
-
-                                    Select Case _XmlRead.Name
-
-                                        Case "ForeColor" : Me.StringStyle.ForeColor = Me._GetColor(_XmlRead.Value)
-                                        Case "BackColor"
-                                            If Not _XmlRead.Value = "" Then Me.StringStyle.BackColor = Me._GetColor(_XmlRead.Value)
-
-                                        Case "FontFamily" : Me.StringStyle.FontFamily = _XmlRead.Value
-                                        Case "FontSize" : Me.StringStyle.FontSize = _XmlRead.Value
-
-                                        Case "FontBold" : Me.StringStyle.FontBold = CType(_XmlRead.Value, Boolean)
-                                        Case "FontItalic" : Me.StringStyle.FontItalic = CType(_XmlRead.Value, Boolean)
-                                        Case "FontUnderline" : Me.StringStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
-
-                                    End Select
-
-                                End While
-
-                            End If
-
-                            ' --------------------------------------
-                            ' Tag style
-                            ' --------------------------------------
-                            If _XmlRead.Name = "Tag" Then
-
-                                ' Same attribute rules as the Attribute element above.
-                                While _XmlRead.MoveToNextAttribute
-
-                                    Select Case _XmlRead.Name
-
-                                        Case "ForeColor" : Me.TagStyle.ForeColor = Me._GetColor(_XmlRead.Value)
-                                        Case "BackColor"
-                                            If Not _XmlRead.Value = "" Then Me.TagStyle.BackColor = Me._GetColor(_XmlRead.Value)
-
-                                        Case "FontFamily" : Me.TagStyle.FontFamily = _XmlRead.Value
-                                        Case "FontSize" : Me.TagStyle.FontSize = _XmlRead.Value
-
-                                        Case "FontBold" : Me.TagStyle.FontBold = CType(_XmlRead.Value, Boolean)
-                                        Case "FontItalic" : Me.TagStyle.FontItalic = CType(_XmlRead.Value, Boolean)
-                                        Case "FontUnderline" : Me.TagStyle.FontUnderline = CType(_XmlRead.Value, Boolean)
-
-                                    End Select
-
-                                End While
-
-                            End If
-
-                        End If
-
-                End Select
-
-            End While
-
-            ' Releases the file opened by the reader.
-            _XmlRead.Close()
+                ' Releases the file opened by the reader.
+            End Using
 
         End Sub
 
