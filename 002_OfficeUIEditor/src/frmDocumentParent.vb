@@ -323,6 +323,8 @@ Public Class frmDocumentParent
                 Package = New PackageManager.Document(.FileName)
 
                 Call Me.PackageLoaded()
+                ' The explorer is rebuilt on the new package, so it no longer works on the old one.
+                Call Me.Explorer.LoadExplorer()
 
                 ' Reload active part and images.
                 If _ActivePart <> modGlobal.XMLParts.None Then

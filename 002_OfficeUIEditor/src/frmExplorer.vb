@@ -56,6 +56,8 @@ Public Class frmExplorer
     Public Sub LoadExplorer()
         ' Nothing is built until a parent form has been supplied.
         If Me._ParentForm Is Nothing Then Return
+        ' The parent's package, which Save As replaces with the one of the new file.
+        Me._Package = Me._ParentForm.Package
 
         Me.tvOutline.SuspendLayout()
         Me.lstImages.SuspendLayout()

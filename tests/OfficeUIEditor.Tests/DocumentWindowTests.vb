@@ -204,6 +204,13 @@ Public Class DocumentWindowTests
         Assert.Equal(Path.GetFileName(saved), wnd.TabText)
         Assert.Equal(Path.GetFileName(saved), wnd.Explorer.tvOutline.Nodes(0).Text)
         Assert.Equal(Ribbon, wnd.Editor.Text)
+        ' The explorer works on the new file too.
+        UI.Answer(Sub(f)
+                      title = f.Text
+                      UI.Click("Cancel")(f)
+                  End Sub)
+        wnd.Explorer.tsiProperties.PerformClick()
+        Assert.Equal(Path.GetFileName(saved) & " Properties", title)
         wnd.Close()
         Assert.True(wnd.IsDisposed)
         Assert.Equal(Ribbon, PartText(saved))
