@@ -144,26 +144,24 @@ Public Class OptionsTests
         Dim main As frmMain = UI.MainForm()
         Dim command As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CLASSES_ROOT\HTTP\shell\open\command", "", ""))
         Dim urls As String = Path.Combine(Path.GetDirectoryName(command.Split(""""c)(1)), "urls.txt")
-        Dim count As Integer = If(File.Exists(urls), File.ReadAllLines(urls).Length, 0)
-        main.miCheckForUpdates.PerformClick()
-        For i As Integer = 1 To 100
-            If File.Exists(urls) AndAlso File.ReadAllLines(urls).Length > count Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
         Dim v As Version = GetType(frmMain).Assembly.GetName().Version
-        Assert.Equal("http://www.ribbon-editor.example/index.php/RibbonEditor/Version/" & v.ToString(3), File.ReadAllLines(urls).Last())
+        ' Clicks Check for Updates and gives the URL that the browser then records.
+        Dim checkForUpdates As Func(Of String) = Function()
+                                                     Dim count As Integer = If(File.Exists(urls), File.ReadAllLines(urls).Length, 0)
+                                                     main.miCheckForUpdates.PerformClick()
+                                                     For i As Integer = 1 To 100
+                                                         If File.Exists(urls) AndAlso File.ReadAllLines(urls).Length > count Then Exit For
+                                                         Threading.Thread.Sleep(100)
+                                                     Next
+                                                     Return File.ReadAllLines(urls).Last()
+                                                 End Function
+        Assert.Equal("http://www.ribbon-editor.example/index.php/RibbonEditor/Version/" & v.ToString(3), checkForUpdates())
 
         ' A browser registered without quotes is found too, and closing still builds the jump list.
         Dim key As String = "HKEY_CLASSES_ROOT\HTTP\shell\open\command"
         Try
             Microsoft.Win32.Registry.SetValue(key, "", command.Replace("""", ""))
-            File.Delete(urls)
-            main.miCheckForUpdates.PerformClick()
-            For i As Integer = 1 To 100
-                If File.Exists(urls) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.True(File.Exists(urls))
+            Assert.Equal("http://www.ribbon-editor.example/index.php/RibbonEditor/Version/" & v.ToString(3), checkForUpdates())
             KeepingConfig(AddressOf main.Close)
             Assert.True(main.IsDisposed)
         Finally
