@@ -28,7 +28,7 @@ Public Class PowerPoint
 
 #Region " Dialogs declarations "
     ''' <summary>
-    ''' Provides access to different save and open file dialogs for Power File files.
+    ''' Provides access to different save and open file dialogs for PowerPoint files.
     ''' </summary>
     ''' <remarks>
     ''' Returned dialog objects could be changed to fit specific needs.
@@ -38,7 +38,7 @@ Public Class PowerPoint
         ''' Returns a save file dialog object.
         ''' </summary>
         ''' <param name="Filter">Filter level to be used. The filter can be used
-        ''' to only show files for specific Power File version.</param>
+        ''' to only show files for specific PowerPoint version.</param>
         Public Function SaveDialog(ByVal Filter As PowerPoint.ePPFileFormats) As SaveFileDialog
             Dim dlg As New SaveFileDialog()
             With dlg
@@ -142,7 +142,7 @@ Public Class PowerPoint
 
 #Region "Properties"
 
-#Region "PPTContentType"
+#Region "PresentationVersion"
     ''' <summary>
     ''' This returns the version given to the constructor, or xl2007 when none was given.
     ''' </summary>
@@ -157,7 +157,7 @@ Public Class PowerPoint
 #End Region
 
 #Region "Private members"
-    Private Const presentationmlNamespace As String = "http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"
+    Private Const officeDocumentNamespace As String = "http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"
 
     Private Const relationshipNamespace As String = "http://schemas.openxmlformats.org/officeDocument/2006/relationships"
     Private Const corePropertiesSchema As String = "http://schemas.openxmlformats.org/package/2006/metadata/core-properties"
@@ -189,17 +189,17 @@ Public Class PowerPoint
 
     Private m_eVersion As ePPVersions
 
-    Private Function _ReadWorkbookContent(ByVal pkg As System.IO.Packaging.Package) As System.Xml.XmlDocument
-        Dim xmlWBContent As New Xml.XmlDocument
-        Dim uriwbContent As New Uri("/ppt/presentation.xml", UriKind.Relative)
+    Private Function _ReadPresentationContent(ByVal pkg As System.IO.Packaging.Package) As System.Xml.XmlDocument
+        Dim xmlDoc As New Xml.XmlDocument
+        Dim u As New Uri("/ppt/presentation.xml", UriKind.Relative)
         ' GetPart throws when the package has no /ppt/presentation.xml part.
-        Dim pkgpartwbContent As System.IO.Packaging.PackagePart = pkg.GetPart(uriwbContent)
-        Using sr As StreamReader = New StreamReader(pkgpartwbContent.GetStream(FileMode.Open, FileAccess.Read))
+        Dim part As System.IO.Packaging.PackagePart = pkg.GetPart(u)
+        Using sr As StreamReader = New StreamReader(part.GetStream(FileMode.Open, FileAccess.Read))
             If sr Is Nothing Then Return Nothing
-            xmlWBContent.LoadXml(sr.ReadToEnd())
+            xmlDoc.LoadXml(sr.ReadToEnd())
             sr.Close()
         End Using
-        Return xmlWBContent
+        Return xmlDoc
     End Function
 
 
@@ -232,11 +232,10 @@ Public Class PowerPoint
         frompart.CreateRelationship(topart.Uri, TargetMode.Internal, relationship)
     End Sub
 
-    Private Function CreateExtendedPart(ByVal p As Package, ByVal fileStream As String, ByVal uri As String, ByVal contenttype As String, ByVal relationship As String, ByVal relatewith As PackagePart()) As PackagePart
+    Private Function CreateExtendedPart(ByVal p As Package, ByVal xml As String, ByVal uri As String, ByVal contenttype As String, ByVal relationship As String, ByVal relatewith As PackagePart()) As PackagePart
         Dim part As PackagePart
         Dim oUri As Uri
         Dim xmlDoc As New XmlDocument
-        Dim xmlStyle As New XmlDocument
 
         ' CreatePartUri needs a relative URI and adds the leading slash, so
         ' "ppt/slides/slide1.xml" becomes "/ppt/slides/slide1.xml".
@@ -245,25 +244,24 @@ Public Class PowerPoint
 
         ' Every part in relatewith gets a relationship to the new part. An empty array creates the
         ' part with no incoming relationship.
-        For Each rel As PackagePart In relatewith
-            rel.CreateRelationship(part.Uri, TargetMode.Internal, relationship)
+        For Each source As PackagePart In relatewith
+            source.CreateRelationship(part.Uri, TargetMode.Internal, relationship)
         Next
 
-        xmlDoc.LoadXml(fileStream)
+        xmlDoc.LoadXml(xml)
         Using s As Stream = part.GetStream(FileMode.Create, FileAccess.Write)
             xmlDoc.Save(s)
         End Using
-        xmlDoc = Nothing
         Return part
     End Function
 
-    Private Function CreateBasicPart(ByVal fileStream As String, ByVal pptPackage As Package, ByVal uri As String, ByVal contentType As String, ByVal relType As String) As PackagePart
+    Private Function CreateBasicPart(ByVal xml As String, ByVal pptPackage As Package, ByVal uri As String, ByVal contentType As String, ByVal relType As String) As PackagePart
         Dim pptUri As Uri = PackUriHelper.CreatePartUri(New Uri(uri, UriKind.Relative))
         Dim pptPart As PackagePart = pptPackage.CreatePart(pptUri, contentType)
         ' The relationship is created at package level, so this helper suits only root parts.
         pptPackage.CreateRelationship(pptPart.Uri, TargetMode.Internal, relType)
         Dim xmlDoc As New XmlDocument
-        xmlDoc.LoadXml(fileStream)
+        xmlDoc.LoadXml(xml)
         Using s As Stream = pptPart.GetStream(FileMode.Create, FileAccess.Write)
             xmlDoc.Save(s)
         End Using
@@ -298,7 +296,7 @@ Public Class PowerPoint
                 ' This is the root part, reached through the package-level officeDocument
                 ' relationship. Its content type decides whether the file is a presentation, a
                 ' template, or macro-enabled.
-                Dim ppt_part As PackagePart = CreateBasicPart(My.Resources.pp_PresentationXML_2007, pptPackage, "ppt/presentation.xml", m_PPTContentType, presentationmlNamespace)
+                Dim ppt_part As PackagePart = CreateBasicPart(My.Resources.pp_PresentationXML_2007, pptPackage, "ppt/presentation.xml", m_PPTContentType, officeDocumentNamespace)
 
                 Dim rel_parts As PackagePart() = {ppt_part}
 
@@ -403,7 +401,7 @@ Public Class PowerPoint
     Public Function SaveAs(ByVal pkg As Package, ByVal NewName As String) As Boolean
         Try
             Dim u As New Uri("/ppt/presentation.xml", UriKind.Relative)
-            Dim xmlDoc As XmlDocument = _ReadWorkbookContent(pkg)
+            Dim xmlDoc As XmlDocument = _ReadPresentationContent(pkg)
             _StoreContentType(Path.GetExtension(NewName).Replace(".", ""))
             ' The slides, master and theme keep their relationship ids, which presentation.xml
             ' refers to.

@@ -116,18 +116,18 @@ Public Class Word
     ' *  </summary>
     ' *
     ' *********************************************************************************
-    Private Function _ReadWorkbookContent(pkg As Package) As XmlDocument
+    Private Function _ReadDocumentContent(pkg As Package) As XmlDocument
 
         ' Loads the whole body of /word/document.xml into memory as a DOM.
         Dim xmlDoc As New XmlDocument
         Dim u As New Uri("/word/document.xml", UriKind.Relative)
         Dim part As PackagePart = pkg.GetPart(u)
 
-        Using resultSet As New StreamReader(part.GetStream(FileMode.Open, FileAccess.Read))
+        Using sr As New StreamReader(part.GetStream(FileMode.Open, FileAccess.Read))
 
-            If (resultSet Is Nothing) Then Return Nothing
-            xmlDoc.LoadXml(resultSet.ReadToEnd)
-            resultSet.Close()
+            If (sr Is Nothing) Then Return Nothing
+            xmlDoc.LoadXml(sr.ReadToEnd)
+            sr.Close()
 
         End Using
 
@@ -245,8 +245,7 @@ Public Class Word
         Try
 
             Dim u As Uri
-            Dim partDummy As PackagePart
-            Dim partWorkbook As PackagePart
+            Dim partDocument As PackagePart
             Dim uDummy As New Uri("/default.xml", UriKind.Relative)
 
             ' Create the package
@@ -254,7 +253,7 @@ Public Class Word
 
             ' Create a dummy XML file that contains basic OpenXML information.
             ' It will be removed at the end of the process
-            partDummy = pkg.CreatePart(uDummy, "application/xml")
+            pkg.CreatePart(uDummy, "application/xml")
 
             Dim xmlDoc As XmlDocument = _CreateDocument()
 
@@ -263,17 +262,17 @@ Public Class Word
 
             ' The content type comes from the last _StoreContentType call, so it follows the file
             ' extension and not the version.
-            partWorkbook = pkg.CreatePart(u, m_DocumentContentType)
+            partDocument = pkg.CreatePart(u, m_DocumentContentType)
             ' Closing the writer pushes its buffer into the part stream, and this must happen
             ' before pkg.Flush. Otherwise the flush could write an empty or partial part.
-            Dim sw As New StreamWriter(partWorkbook.GetStream(FileMode.Create, FileAccess.Write))
+            Dim sw As New StreamWriter(partDocument.GetStream(FileMode.Create, FileAccess.Write))
 
             xmlDoc.Save(sw)
             sw.Close()
             pkg.Flush()
 
             ' Create Relationship /_rels/.rels with /word/document.xml part
-            pkg.CreateRelationship(u, TargetMode.Internal, "http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument", "rId1")
+            pkg.CreateRelationship(u, TargetMode.Internal, relationSchema_2006 & "officeDocument", "rId1")
 
             ' Only the 2010 version gets the style, settings and web-settings parts; a 2007 file
             ' holds the main document alone.
@@ -288,8 +287,6 @@ Public Class Word
 
                 ' Create styles XML file
                 xmlDocStyles = _CreateStylesWithEffects()
-                u1 = Nothing
-                u2 = Nothing
 
                 u1 = New Uri("/word/stylesWithEffects.xml", UriKind.Relative)
                 ' Relationship targets on a part resolve against that part's folder, so
@@ -305,7 +302,7 @@ Public Class Word
                 pkg.Flush()
 
                 ' Create Relationship /word/_rels/document.xml.rels with word/stylesWithEffects.xml
-                partWorkbook.CreateRelationship(u2, TargetMode.Internal, "http://schemas.microsoft.com/office/2007/relationships/stylesWithEffects", "rId1")
+                partDocument.CreateRelationship(u2, TargetMode.Internal, relationSchema_2007 & "stylesWithEffects", "rId1")
 
                 ' Styles
                 xmlDocStyles = _CreateStyles()
@@ -319,7 +316,7 @@ Public Class Word
                 pkg.Flush()
 
                 ' Create Relationship /word/_rels/document.xml.rels with word/styles.xml
-                partWorkbook.CreateRelationship(u2, TargetMode.Internal, "http://schemas.openxmlformats.org/officeDocument/2006/relationships/styles", "rId2")
+                partDocument.CreateRelationship(u2, TargetMode.Internal, relationSchema_2006 & "styles", "rId2")
 
                 ' Settings
                 xmlDocStyles = _CreateSettings()
@@ -333,7 +330,7 @@ Public Class Word
                 pkg.Flush()
 
                 ' Create Relationship /word/_rels/document.xml.rels with word/settings.xml
-                partWorkbook.CreateRelationship(u2, TargetMode.Internal, "http://schemas.openxmlformats.org/officeDocument/2006/relationships/settings", "rId3")
+                partDocument.CreateRelationship(u2, TargetMode.Internal, relationSchema_2006 & "settings", "rId3")
 
                 ' WebSettings
                 xmlDocStyles = _CreateWebSettings()
@@ -347,7 +344,7 @@ Public Class Word
                 pkg.Flush()
 
                 ' Create Relationship /word/_rels/document.xml.rels with word/webSettings.xml
-                partWorkbook.CreateRelationship(u2, TargetMode.Internal, "http://schemas.openxmlformats.org/officeDocument/2006/relationships/webSettings", "rId4")
+                partDocument.CreateRelationship(u2, TargetMode.Internal, relationSchema_2006 & "webSettings", "rId4")
 
             End If
 
@@ -415,7 +412,6 @@ Public Class Word
     ' *********************************************************************************
     Public Function SaveAs(pkg As System.IO.Packaging.Package, NewName As String) As Boolean
         Dim u As Uri = Nothing
-        Dim old As Uri = Nothing
 
         m_FullPath = NewName
 
@@ -429,7 +425,7 @@ Public Class Word
             ' The body must be read before the part is deleted below, since nothing else keeps its
             ' content. If the package has no /word/document.xml, GetPart throws and the method
             ' returns False.
-            Dim xmlDoc As XmlDocument = _ReadWorkbookContent(pkg)
+            Dim xmlDoc As XmlDocument = _ReadDocumentContent(pkg)
 
             ' NewName is used here only for its extension, which selects the main content type of
             ' the recreated part.
@@ -440,9 +436,6 @@ Public Class Word
             ' relationships. The package is flushed but not closed; it belongs to the caller, who
             ' must still close it to finish writing.
             MainPart.Retype(pkg, u, m_DocumentContentType, xmlDoc)
-
-            u = Nothing
-            old = Nothing
 
             Return True
 
