@@ -143,13 +143,13 @@ Public Class frmDocumentParent
     ''' </summary>
     Private Sub LoadXmlSchemas()
 
-        Dim strFile As String = String.Concat(My.Application.Info.DirectoryPath, "\data\schemas\")
+        Dim schemaFolder As String = String.Concat(My.Application.Info.DirectoryPath, "\data\schemas\")
 
         ' Confirm that path does not contain a NULL or empty string.
-        If Not strFile Is Nothing AndAlso Not strFile.Length = 0 Then
+        If Not schemaFolder Is Nothing AndAlso Not schemaFolder.Length = 0 Then
             Try
                 ' Get path of XSD files.
-                Dim files() As String = Directory.GetFiles(strFile, "CustomUI*.xsd")
+                Dim files() As String = Directory.GetFiles(schemaFolder, "CustomUI*.xsd")
                 Dim fileName As String
                 ' Store schema object in memory.
                 _customUISchema = New Hashtable(files.Length)
@@ -501,8 +501,6 @@ Public Class frmDocumentParent
     ''' <remarks></remarks>
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1031:DoNotCatchGeneralExceptionTypes")> _
     Public Function ValidateXML(ByVal showValidMessage As Boolean) As Boolean
-        Dim objXmlException As XmlException
-
         ' No sense of continuing if neither editor window or it's
         ' text is empty.
         If _EditorWindow.Scintilla1.Text Is Nothing OrElse _EditorWindow.Scintilla1.Text.Length = 0 Then
@@ -523,21 +521,21 @@ Public Class frmDocumentParent
         _EditorWindow.Scintilla1.Markers.DeleteAll(2)
 
         Try
-            Dim xlDoc As New XmlDocument
+            Dim xmlDoc As New XmlDocument
             ' The schema is picked by ActivePart from the cache built in LoadXmlSchemas, so a
             ' schema must have been loaded for that part.
             Dim xcs As XmlSchema = TryCast(_customUISchema.Item(Me.ActivePart), XmlSchema)
 
             ' Add XML schema to XmlDocument.
-            xlDoc.Schemas.Add(xcs)
+            xmlDoc.Schemas.Add(xcs)
 
             ' Load XML data.
             ' Throws exception if trying to load invalid data.
-            xlDoc.LoadXml(_EditorWindow.Scintilla1.Text)
+            xmlDoc.LoadXml(_EditorWindow.Scintilla1.Text)
 
             ' The root namespace is checked on its own before schema validation so that the
             ' expected namespace can be offered as the fix.
-            If xlDoc.DocumentElement.NamespaceURI.ToString() <> xcs.TargetNamespace Then
+            If xmlDoc.DocumentElement.NamespaceURI <> xcs.TargetNamespace Then
                 Dim vldErrors As ValidationErrors
                 Dim Range As ScintillaNet.Range
 
@@ -546,10 +544,10 @@ Public Class frmDocumentParent
 
                 ' The line is found by searching the editor for the namespace text; +1 turns
                 ' Scintilla's 0-based line number into the 1-based number the list shows.
-                Range = _EditorWindow.Scintilla1.FindReplace.Find(xlDoc.DocumentElement.NamespaceURI.ToString())
+                Range = _EditorWindow.Scintilla1.FindReplace.Find(xmlDoc.DocumentElement.NamespaceURI)
 
                 vldErrors.errorLine = Range.StartingLine.Number + 1
-                vldErrors.errorMsg = My.Resources.idsUnknownNamespace.Replace("|1", xlDoc.DocumentElement.NamespaceURI.ToString())
+                vldErrors.errorMsg = My.Resources.idsUnknownNamespace.Replace("|1", xmlDoc.DocumentElement.NamespaceURI)
                 vldErrors.errorFix = My.Resources.idsCustomUINamespace.Replace("|1", xcs.TargetNamespace)
 
                 Call errors.Add(vldErrors)
@@ -560,11 +558,10 @@ Public Class frmDocumentParent
             End If
 
             ' Validate against an XML schema.
-            xlDoc.Validate(New ValidationEventHandler(AddressOf XmlValidationEventHandler))
+            xmlDoc.Validate(New ValidationEventHandler(AddressOf XmlValidationEventHandler))
 
         Catch xmlErr As XmlException
             Dim vldErrors As ValidationErrors
-            objXmlException = xmlErr
 
             vldErrors = New ValidationErrors()
             vldErrors.customUIPart = [Enum].GetName(GetType(OfficeUIEditor.modGlobal.XMLParts), Me.ActivePart)
@@ -578,23 +575,23 @@ Public Class frmDocumentParent
 
                 ' Error: '<' is an unexpected token. The expected token is '"'.
                 ' Add to ListView.
-                Location = InStr(objXmlException.Message, ". ")
+                Location = InStr(xmlErr.Message, ". ")
 
                 ' XmlException.LineNumber is already 1-based, the same numbering the list and the
                 ' markers use.
-                vldErrors.errorLine = objXmlException.LineNumber
-                vldErrors.errorMsg = objXmlException.Message.Substring(0, Location)
-                vldErrors.errorFix = objXmlException.Message.Substring(Location, Len(objXmlException.Message) - Location)
+                vldErrors.errorLine = xmlErr.LineNumber
+                vldErrors.errorMsg = xmlErr.Message.Substring(0, Location)
+                vldErrors.errorFix = xmlErr.Message.Substring(Location, Len(xmlErr.Message) - Location)
             Else
-                Dim strRegEx As String
+                Dim quotedWord As String
                 Dim Range As ScintillaNet.Range
 
                 ' Other parse errors are located by the first quoted word in the message, with its
                 ' apostrophes removed, searched for in the editor text. Without such a word (e.g.
                 ' "Unexpected end of file has occurred.") or a match, the parser's line is used.
-                strRegEx = Me._ValidationImageRegEx(xmlErr.Message, True)
+                quotedWord = Me._ValidationImageRegEx(xmlErr.Message, True)
 
-                If strRegEx IsNot Nothing Then Range = _EditorWindow.Scintilla1.FindReplace.Find(strRegEx.Replace("'", ""))
+                If quotedWord IsNot Nothing Then Range = _EditorWindow.Scintilla1.FindReplace.Find(quotedWord.Replace("'", ""))
 
                 vldErrors.errorLine = If(Range Is Nothing, xmlErr.LineNumber, Range.EndingLine.Number + 1)
                 vldErrors.errorMsg = My.Resources.idsInvalidXmL
@@ -813,7 +810,6 @@ Public Class frmDocumentParent
         Dim matchCollection As System.Text.RegularExpressions.MatchCollection = System.Text.RegularExpressions.Regex.Matches(e.Message, "(\'[A-Za-z0-9_]+')")
         Dim match As System.Text.RegularExpressions.Match
         Dim range As ScintillaNet.Range
-        Dim text As String
 
         ' More than likely, if this happens to be true, then there
         ' could be 2 errors per line - treat as is as expected token
@@ -847,13 +843,11 @@ Public Class frmDocumentParent
 
         ' Did we find anything?
         If match.Success Then
-            range = Nothing
 
             ' If value of captured group is 2 apostrophes, then we are searching for empty value.
             ' Otherwise, look for the line containing the XML element or attribute.
             If match.Groups(1).Value = "''" Then
-                text = match.Groups(1).Value.Replace("'", """")
-                range = editor.FindReplace.Find(text)
+                range = editor.FindReplace.Find(match.Groups(1).Value.Replace("'", """"))
             Else
                 range = editor.FindReplace.Find(match.Groups(1).Value.Replace("'", ""), ScintillaNet.SearchFlags.WholeWord)
             End If
@@ -1218,13 +1212,13 @@ Public Class frmDocumentParent
         End Select
 
         ' Set document as read-only if it is reported as such.
-        Dim [readOnly] As String = If(Package.IsReadOnly, String.Concat(" (", My.Resources.idsReadOnly, ")"), String.Empty)
+        Dim readOnlySuffix As String = If(Package.IsReadOnly, String.Concat(" (", My.Resources.idsReadOnly, ")"), String.Empty)
 
         ' Set edit options appropriately.
         Call ChangePackageButtonState(True)
 
         ' Set text as filename title.
-        Me.TabText = Path.GetFileName(Package.FileName) & [readOnly]
+        Me.TabText = Path.GetFileName(Package.FileName) & readOnlySuffix
 
         ' Set text as full package path.
         Me.ToolTipText = Package.FileName
@@ -1387,7 +1381,7 @@ Public Class frmDocumentParent
     Friend Sub LoadImages(ByVal partType As modGlobal.XMLParts)
         If _EditorWindow Is Nothing Then Exit Sub
 
-        Dim images As New List(Of PackageManager.Images.ImageContainer)
+        Dim images As List(Of PackageManager.Images.ImageContainer)
 
         ' Read all images related to Office doocument.
         Dim imageCol As New PackageManager.Images(Package, partType)
@@ -1488,24 +1482,15 @@ Public Class frmDocumentParent
         If Package.IsDirty Or hasDocument Then
             ' Save stays disabled for read-only packages. When hasDocument is False and the
             ' package is not dirty, the Save items keep their previous state.
-            frmMain.miSave.Enabled = InlineAssignHelper(frmMain.miSave.Enabled, hasDocument AndAlso Not Package.IsReadOnly)
-            frmMain.tsiSave.Enabled = InlineAssignHelper(frmMain.tsiSave.Enabled, hasDocument AndAlso Not Package.IsReadOnly)
+            frmMain.miSave.Enabled = hasDocument AndAlso Not Package.IsReadOnly
+            frmMain.tsiSave.Enabled = hasDocument AndAlso Not Package.IsReadOnly
         End If
 
-        frmMain.miSaveAs.Enabled = InlineAssignHelper(frmMain.miSaveAs.Enabled, hasDocument)
+        frmMain.miSaveAs.Enabled = hasDocument
         frmMain.miPrintPreview.Enabled = hasDocument
         frmMain.miPrint.Enabled = hasDocument
         frmMain.tsiPrint.Enabled = hasDocument
     End Sub
-
-    ''' <summary>
-    ''' A property passed to a ByRef parameter is copied back by Visual Basic, so each call sets the
-    ''' property to value, just as a plain assignment would.
-    ''' </summary>
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
-    End Function
 
 #End Region
 
@@ -1546,9 +1531,8 @@ Public Class frmDocumentParent
                 ElseIf _isValidDocument(fileName) Then
                     ' Open an document in a new process and allow the process to close itself
                     ' Creates a new instance for each of these windows.
-                    Dim x As New frmDocumentParent(fileName)
-                    x.Show(My.Forms.frmMain.dckPanel)
-                    x = Nothing
+                    Dim documentWindow As New frmDocumentParent(fileName)
+                    documentWindow.Show(My.Forms.frmMain.dckPanel)
 
                     ' Load file into Recent files list.
                     My.Forms.frmMain.AddToRecent(fileName)

@@ -94,11 +94,11 @@ Public Class frmMain
             Dim link As Microsoft.WindowsAPICodePack.Taskbar.JumpListLink = Nothing
             For Each file In opts.RecentFilesList
 
-                link = New Microsoft.WindowsAPICodePack.Taskbar.JumpListLink(Diagnostics.Process.GetCurrentProcess().MainModule.FileName, IO.Path.GetFileName(file))
+                link = New Microsoft.WindowsAPICodePack.Taskbar.JumpListLink(executablePath, IO.Path.GetFileName(file))
                 ' The path is wrapped in quotes so a path with spaces still reaches Load as one
                 ' argument.
                 link.Arguments = """" & file & """"
-                link.IconReference = New Microsoft.WindowsAPICodePack.Shell.IconReference(Diagnostics.Process.GetCurrentProcess().MainModule.FileName, 0)
+                link.IconReference = New Microsoft.WindowsAPICodePack.Shell.IconReference(executablePath, 0)
                 customCategory.AddJumpListItems(link)
             Next
             list.AddCustomCategories(customCategory)
@@ -165,11 +165,8 @@ Public Class frmMain
             If xl.GenerateWorkbook(dlgFile.FileName) Then
                 Dim xlWindow As New frmDocumentParent(dlgFile.FileName)
                 xlWindow.Show(Me.dckPanel)
-                xlWindow = Nothing
             End If
         End If
-        dlgFile = Nothing
-        xlDialogs = Nothing
     End Sub
 
     ''' <summary>
@@ -182,10 +179,8 @@ Public Class frmMain
             If pp.GeneratePresentation(dlgFile.FileName) Then
                 Dim ppWindow As New frmDocumentParent(dlgFile.FileName)
                 ppWindow.Show(Me.dckPanel)
-                ppWindow = Nothing
             End If
         End If
-        dlgFile = Nothing
     End Sub
 
     ''' <summary>
@@ -199,10 +194,8 @@ Public Class frmMain
             If wd.GenerateDocument(dlgFile.FileName) Then
                 Dim wdWindow As New frmDocumentParent(dlgFile.FileName)
                 wdWindow.Show(Me.dckPanel)
-                wdWindow = Nothing
             End If
         End If
-        dlgFile = Nothing
     End Sub
 
     Private Sub FileToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -248,9 +241,8 @@ Public Class frmMain
 
                 ' Get a reference to the parent window docking...
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    Dim xlDocContainer As New frmDocumentParent(.FileName)
-                    xlDocContainer.Show(Me.dckPanel)
-                    xlDocContainer = Nothing
+                    Dim documentWindow As New frmDocumentParent(.FileName)
+                    documentWindow.Show(Me.dckPanel)
                     ' Store the file location...
                     Me.AddToRecent(.FileName)
                 End If
@@ -503,7 +495,7 @@ Public Class frmMain
         wndParent.QuickReplace()
     End Sub
 
-    Private Sub miGoTo_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miGoTo.Click
+    Private Sub miGoTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miGoTo.Click
         Dim wndParent As frmDocumentParent = DirectCast(Me.dckPanel.ActiveDocument, frmDocumentParent)
         If wndParent Is Nothing Then Exit Sub
 
@@ -601,11 +593,9 @@ Public Class frmMain
         If System.IO.File.Exists(filename) Then
             Me.AddToRecent(filename)
             Me.ReadRecentFiles()
-            Dim xlDocContainer As New frmDocumentParent(filename)
-            xlDocContainer.Show(Me.dckPanel)
+            Dim documentWindow As New frmDocumentParent(filename)
+            documentWindow.Show(Me.dckPanel)
 
-            xlDocContainer = Nothing
-            toolStripItem = Nothing
         Else
             If MessageBox.Show(My.Resources.idsFileNotFound, My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 Dim opts As New Options.File.General
@@ -672,9 +662,8 @@ Public Class frmMain
                 End If
 
                 ' Get a reference to the parent window docking...
-                Dim xlDocContainer As New frmDocumentParent(filename)
-                xlDocContainer.Show(Me.dckPanel)
-                xlDocContainer = Nothing
+                Dim documentWindow As New frmDocumentParent(filename)
+                documentWindow.Show(Me.dckPanel)
 
                 ' Store the file location...
                 Me.AddToRecent(filename)
@@ -711,9 +700,8 @@ Public Class frmMain
                 End If
 
                 ' Get a reference to the parent window docking...
-                Dim xlDocContainer As New frmDocumentParent(filename)
-                xlDocContainer.Show(Me.dckPanel)
-                xlDocContainer = Nothing
+                Dim documentWindow As New frmDocumentParent(filename)
+                documentWindow.Show(Me.dckPanel)
 
                 ' Store the file location...
                 Me.AddToRecent(filename)

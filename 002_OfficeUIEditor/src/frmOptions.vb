@@ -203,22 +203,20 @@ Public Class frmOptions
         _Style.FontItalic = Me.chkFontItalic.Checked
         _Style.FontUnderline = Me.chkFontUnderline.Checked
         Select Case cboStyles.SelectedIndex
-            Case 0
+            Case Options.File.Styler.SyntaxElements.Attributes
                 _Styler.AttributeStyle = _Style
-            Case 1
+            Case Options.File.Styler.SyntaxElements.Comments
                 _Styler.CommentStyle = _Style
-            Case 2
+            Case Options.File.Styler.SyntaxElements.Strings
                 _Styler.StringStyle = _Style
-            Case 3
+            Case Options.File.Styler.SyntaxElements.Tags
                 _Styler.TagStyle = _Style
         End Select
         _Styler.Write()
     End Sub
 
     Private Sub pbForeColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbForeColor.Click
-        Dim selectedColor As Color
-        selectedColor = _ShowColorDialog(pbForeColor.BackColor)
-        pbForeColor.BackColor = selectedColor
+        pbForeColor.BackColor = _ShowColorDialog(pbForeColor.BackColor)
     End Sub
 
     ''' <summary>
@@ -239,9 +237,7 @@ Public Class frmOptions
     End Function
 
     Private Sub pbBackGround_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbBackGround.Click
-        Dim selectedColor As Color
-        selectedColor = _ShowColorDialog(pbBackGround.BackColor)
-        pbBackGround.BackColor = selectedColor
+        pbBackGround.BackColor = _ShowColorDialog(pbBackGround.BackColor)
     End Sub
 
     Private Sub btnResetStyle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetStyle.Click

@@ -21,8 +21,8 @@ Public Class frmToolbox
         _ParentForm.ToolboxWindow = Nothing
     End Sub
 
-    Private Sub frmSnippetManager_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim g As ToolboxGroup = Nothing
+    Private Sub frmToolbox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim g As ToolboxGroup
 
         '
         'Group #1 - CustomUIs

@@ -37,11 +37,8 @@ Module modGlobal
 #Region "Fonctions"
     Friend Function _IsValidImage(ByVal fileName As String)
         Try
-            Dim tmpImage As System.Drawing.Image
-
-            tmpImage = System.Drawing.Image.FromFile(fileName)
             ' Disposed at once, so the file is not left open.
-            tmpImage.Dispose()
+            System.Drawing.Image.FromFile(fileName).Dispose()
             Return True
         Catch ex As OutOfMemoryException
             ' Image.FromFile reports an unreadable or unsupported image format this way; a missing
