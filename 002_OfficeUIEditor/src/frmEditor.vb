@@ -407,7 +407,7 @@ Public Class frmEditor
     ''' <summary>
     ''' Only clicks in a marker margin toggle a bookmark; InitializeSettings makes margin 1 one.
     ''' </summary>
-    Private Sub Scintilla1_MarginClick1(ByVal sender As Object, ByVal e As ScintillaNet.MarginClickEventArgs) Handles Scintilla1.MarginClick
+    Private Sub Scintilla1_MarginClick(ByVal sender As Object, ByVal e As ScintillaNet.MarginClickEventArgs) Handles Scintilla1.MarginClick
         If e.Margin.IsMarkerMargin = True Then
             ' Only the bookmark's own bit counts, so a line with the error marker 2 takes one too.
             If (e.Line.GetMarkerMask And Scintilla1.Markers(1).Mask) > 0 Then
@@ -447,7 +447,7 @@ Public Class frmEditor
         End If
     End Sub
 
-    Private Sub cmiValidate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsiValidateCustomUI.Click
+    Private Sub tsiValidateCustomUI_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsiValidateCustomUI.Click
         If _ParentForm Is Nothing Then _ParentForm = CType(ParentForm, frmDocumentParent)
         _ParentForm.ValidateXML(True)
     End Sub
@@ -536,15 +536,15 @@ Public Class frmEditor
     ''' Clears every view check first so that at most one stays checked. A view outside these four,
     ''' such as SmallIcon, leaves none checked and stalls the cycle above.
     ''' </summary>
-    Private Sub _SetListViewDisplay(ByVal e As View)
+    Private Sub _SetListViewDisplay(ByVal viewMode As View)
         With Me
             .tsiViewTiles.Checked = False
             .tsiViewIcons.Checked = False
             .tsiViewList.Checked = False
             .tsiViewDetails.Checked = False
         End With
-        ListView1.View = e
-        Select Case e
+        ListView1.View = viewMode
+        Select Case viewMode
             Case View.Tile : Me.tsiViewTiles.Checked = True
             Case View.LargeIcon : Me.tsiViewIcons.Checked = True
             Case View.List : Me.tsiViewList.Checked = True
@@ -570,10 +570,9 @@ Public Class frmEditor
     End Sub
 
     Private Sub tsiAddImageFromFileSystem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsiAddImageFromFileSystem.Click, cmiAddImagesFromFileSystem.Click
-        Dim p As Part = _ParentForm.Package.GetPart(_ParentForm.ActivePart)
-        Dim k As New Images.Dialogs()
+        Dim dialogs As New Images.Dialogs()
         Dim s As String
-        With k.OpenDialog
+        With dialogs.OpenDialog
             If .ShowDialog(frmMain) = Windows.Forms.DialogResult.OK Then
                 For Each s In .FileNames
                     ' Each file goes into the document first and then into this part. A failure in
@@ -594,7 +593,6 @@ Public Class frmEditor
         'Suspend the layouts to avoid screen flickering
         ListView1.SuspendLayout()
         'Remove all selected CustomUIImages from the Document (it will stay untouched in the CustomUIEditor's memory)
-        Dim frm As frmDocumentParent = CType(Me.ParentForm, frmDocumentParent)
 
         If ListView1.SelectedItems.Count = 0 Then ListView1.ResumeLayout() : Exit Sub
         If MessageBox.Show("The selected images will be removed from this customUI." & vbNewLine & vbNewLine _
@@ -614,7 +612,6 @@ Public Class frmEditor
             Me.InitializeAutoComplete()
             _ParentForm.Explorer.LoadExplorer()
         End If
-        frm = Nothing
         ListView1.ResumeLayout()
     End Sub
 
@@ -629,14 +626,12 @@ Public Class frmEditor
         dlgs.DefaultText = itm.Text
         ' Each row's Tag must hold an Images.ImageContainer, and CType throws for any other type.
         dlgs.SelectedFilter = CType(itm.Tag, Images.ImageContainer).Extension
-        Dim k As SaveFileDialog = dlgs.SaveDialog
-        If k.ShowDialog(frmMain) = Windows.Forms.DialogResult.OK Then
+        Dim saveDialog As SaveFileDialog = dlgs.SaveDialog
+        If saveDialog.ShowDialog(frmMain) = Windows.Forms.DialogResult.OK Then
             ' The export finds the image by its file name in the package, which the row text (its
             ' ID) need not match, e.g. after a rename.
-            m_Part.ExportImage(Path.GetFileName(CType(itm.Tag, Images.ImageContainer).FullPath), k.FileName)
+            m_Part.ExportImage(Path.GetFileName(CType(itm.Tag, Images.ImageContainer).FullPath), saveDialog.FileName)
         End If
-        k = Nothing
-        itm = Nothing
     End Sub
 
 #End Region
@@ -656,7 +651,7 @@ Public Class frmEditor
                             ' VBA takes the module name from this first line when the file is
                             ' imported, so it must come before the code. Example: saving as
                             ' "RibbonX.bas" writes Attribute VB_Name = "RibbonX".
-                            .WriteLine("Attribute VB_Name = " & Chr(34) & Path.GetFileNameWithoutExtension(dlg.FileName) & Chr(34))
+                            .WriteLine("Attribute VB_Name = " & ControlChars.Quote & Path.GetFileNameWithoutExtension(dlg.FileName) & ControlChars.Quote)
                             .Write(Scintilla2.Text)
                             .Close()
                         End With
@@ -707,7 +702,6 @@ Public Class frmEditor
                 End Try
             End If
         End If
-        f = Nothing
     End Sub
 
     Private Sub ListView1_Invalidated(ByVal sender As Object, ByVal e As System.Windows.Forms.InvalidateEventArgs) Handles ListView1.Invalidated
@@ -763,7 +757,7 @@ Public Class frmEditor
     End Sub
 #End Region
 
-#Region "  Fix Issue when Opening Docuemnt Enabled Save Bug  "
+#Region "  Clear Modified when Shown  "
     'Need to call the Modified once Form is Shown
     'This fixes the Enabled Save menu item when opening a Document when there had been no modifications
     Private Sub frmEditor_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
@@ -794,10 +788,7 @@ Public Class frmEditor
                 Else
                     If _IsValidDocument(f) Then   'Need to use Global _IsValidDocument so it can see all other extensions and check if it is valid
                         Dim d As New frmDocumentParent(f)
-                        ' Clearing d drops only the local reference, and the docked window stays
-                        ' open.
                         d.Show(frmMain.dckPanel)
-                        d = Nothing
                         frmMain.AddToRecent(f)
                     Else
                         MessageBox.Show("The file you are attempting to import or open is not compatible with " & _
@@ -822,8 +813,7 @@ Public Class frmEditor
     ''' control.
     ''' </summary>
     Private Sub Scintilla1_FileDrop(ByVal sender As Object, ByVal e As ScintillaNet.FileDropEventArgs) Handles Scintilla2.FileDrop, Scintilla1.FileDrop
-        Dim arrFiles() As String = e.FileNames
-        For Each f As String In arrFiles
+        For Each f As String In e.FileNames
             If _IsValidImage(f) Then
                 If Not m_Images.FromDocument.AddImage(f) Then Exit Sub
                 If Not m_Images.FromPart.AddImage(f) Then Exit Sub
@@ -836,7 +826,6 @@ Public Class frmEditor
                 If _IsValidDocument(f) Then   'Need to use Global _IsValidDocument so it can see all other extensions and check if it is valid
                     Dim d As New frmDocumentParent(f)
                     d.Show(frmMain.dckPanel)
-                    d = Nothing
                     frmMain.AddToRecent(f)
                 Else
                     MessageBox.Show("The file you are attempting to import or open is not compatible with " & _
@@ -887,7 +876,7 @@ Public Class frmEditor
         _ParentForm.ValidateXML(True)
     End Sub
 
-    Private Sub ToolStripButton1_Click(sender As System.Object, e As System.EventArgs) Handles cmiShowSnippets.Click
+    Private Sub cmiShowSnippets_Click(sender As System.Object, e As System.EventArgs) Handles cmiShowSnippets.Click
         Scintilla1.Snippets.ShowSnippetList()
     End Sub
 End Class

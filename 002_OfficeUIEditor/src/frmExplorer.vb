@@ -84,7 +84,7 @@ Public Class frmExplorer
         customUIPartsNode = New TreeNode("CustomUI Parts", Me._imgs.Images.IndexOfKey("folder"), Me._imgs.Images.IndexOfKey("folder"))
 
         Dim alXmlParts As List(Of XMLParts)
-        Dim tParentNode As TreeNode = Nothing
+        Dim partNode As TreeNode = Nothing
         Dim tRibbonX12Node As TreeNode = Nothing
         Dim tRibbonX14Node As TreeNode = Nothing
         alXmlParts = Me._Package.getCustomUIParts
@@ -94,17 +94,17 @@ Public Class frmExplorer
             ' Only parts named RibbonX12 or RibbonX14 get their own node, and its Tag keeps the
             ' XMLParts value.
             For i = 0 To (alXmlParts.Count - 1)
-                s = alXmlParts.Item(CInt(i)).ToString
+                s = alXmlParts.Item(i).ToString
                 If s = "RibbonX12" Then
-                    tRibbonX12Node = New TreeNode(alXmlParts.Item(CInt(i)).ToString, Me._imgs.Images.IndexOfKey("customui"), Me._imgs.Images.IndexOfKey("customui"))
+                    tRibbonX12Node = New TreeNode(alXmlParts.Item(i).ToString, Me._imgs.Images.IndexOfKey("customui"), Me._imgs.Images.IndexOfKey("customui"))
                     tRibbonX12Node.Tag = XMLParts.RibbonX12
-                    tParentNode = tRibbonX12Node
+                    partNode = tRibbonX12Node
                 ElseIf s = "RibbonX14" Then
-                    tRibbonX14Node = New TreeNode(alXmlParts.Item(CInt(i)).ToString, Me._imgs.Images.IndexOfKey("customui"), Me._imgs.Images.IndexOfKey("customui"))
+                    tRibbonX14Node = New TreeNode(alXmlParts.Item(i).ToString, Me._imgs.Images.IndexOfKey("customui"), Me._imgs.Images.IndexOfKey("customui"))
                     tRibbonX14Node.Tag = XMLParts.RibbonX14
-                    tParentNode = tRibbonX14Node
+                    partNode = tRibbonX14Node
                 End If
-                customUIPartsNode.Nodes.Add(tParentNode)
+                customUIPartsNode.Nodes.Add(partNode)
             Next
         End If
 
@@ -123,9 +123,7 @@ Public Class frmExplorer
             tcNode = New TreeNode(ic.RelationshipID, Me._imgs.Images.IndexOfKey("picture"), Me._imgs.Images.IndexOfKey("picture"))
             tcNode.Tag = ic
 
-            Dim pic As ImageContainer = CType(tcNode.Tag, ImageContainer)
-
-            If pic.PartType = XMLParts.RibbonX12 Then
+            If ic.PartType = XMLParts.RibbonX12 Then
                 ribbonX12Node.Nodes.Add(tcNode)
             Else
                 ribbonX14Node.Nodes.Add(tcNode)
@@ -246,11 +244,9 @@ Public Class frmExplorer
             ' label that spells an XMLParts name exactly opens a part. Part nodes take their text
             ' from the enum's ToString, which keeps them matching.
             If selectedNode.Parent.Text = "CustomUI Parts" AndAlso [Enum].IsDefined(GetType(XMLParts), Me.tvOutline.SelectedNode.Text) Then
-                Dim customScrJavaMeni As XMLParts = CType([Enum].Parse(GetType(XMLParts), selectedNode.Text, True), XMLParts)
-                Me._ParentForm.OpenPart(customScrJavaMeni)
-                customScrJavaMeni = XMLParts.None
+                Dim customUI As XMLParts = CType([Enum].Parse(GetType(XMLParts), selectedNode.Text, True), XMLParts)
+                Me._ParentForm.OpenPart(customUI)
             End If
-            selectedNode = Nothing
         End If
     End Sub
 
@@ -340,7 +336,6 @@ Public Class frmExplorer
             End If
         End If
 
-        dialog = Nothing
     End Sub
 
     ''' <summary>
@@ -457,7 +452,6 @@ Public Class frmExplorer
 
             Return True
         End If
-        sDialog = Nothing
 
         ' Cancelling the dialog returns False, the same as a failed export.
         Return False
@@ -468,19 +462,19 @@ Public Class frmExplorer
     ''' </summary>
     Private Sub cmListView_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmListView.Opening
         Dim enabled As Boolean = True
-        Dim cImage As ListViewItem = Nothing
+        Dim focusedItem As ListViewItem = Nothing
 
         If Me.lstImages.SelectedItems.Count > 0 Then
-            cImage = Me.lstImages.FocusedItem
+            focusedItem = Me.lstImages.FocusedItem
         Else
             enabled = False
         End If
 
         Me.cmiExportImages.Enabled = enabled
 
-        If Not cImage Is Nothing Then
+        If Not focusedItem Is Nothing Then
             'check if media image, disable other options.
-            If CType(cImage.Tag, ImageContainer).ImageType = ImageTypes.Media Then
+            If CType(focusedItem.Tag, ImageContainer).ImageType = ImageTypes.Media Then
                 Me.cmiDeleteImages.Enabled = False
             Else
                 Me.cmiDeleteImages.Enabled = enabled
@@ -499,8 +493,7 @@ Public Class frmExplorer
     ''' context menu opens. cmTreeView_Opening reads SelectedNode to decide what to enable. A click
     ''' on empty space clears the selection, and that menu then cancels itself.
     ''' </summary>
-    Private Sub tvOutline_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvOutline.MouseDown
-        Dim button As System.Windows.Forms.MouseButtons = System.Windows.Forms.MouseButtons.None
+    Private Sub tvOutline_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvOutline.MouseDown
 
         Try
             If (e.Button = Windows.Forms.MouseButtons.Right) Then
@@ -633,14 +626,13 @@ Public Class frmExplorer
         End If
 
 
-        selectedNode = Nothing
     End Sub
 
     ''' <summary>
     ''' Clears every check first so that only the active view stays checked. This keeps the
     ''' toolstrip drop-down and the context menu in step.
     ''' </summary>
-    Private Sub _SetListViewDisplay(ByVal e As System.Windows.Forms.View)
+    Private Sub _SetListViewDisplay(ByVal viewMode As System.Windows.Forms.View)
         With Me
             .cmiViewTile.Checked = False
             .cmiViewIcons.Checked = False
@@ -651,9 +643,9 @@ Public Class frmExplorer
             .tsiViewList.Checked = False
             .tsiViewDetail.Checked = False
         End With
-        Me.lstImages.View = e
+        Me.lstImages.View = viewMode
 
-        Select Case e
+        Select Case viewMode
             Case System.Windows.Forms.View.Tile
                 cmiViewTile.Checked = True
                 Me.tsiViewTiles.Checked = True
@@ -804,15 +796,14 @@ Public Class frmExplorer
             If MsgBox(My.Resources.idsRemovePartFromPackage, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.ProductName) = MsgBoxResult.Yes Then
                 ' The XMLParts value is cast to Part.CustomUIParts by number, so both enums must
                 ' give RibbonX12 and RibbonX14 the same values.
-                Dim customScrJavaMeni As XMLParts = CType([Enum].Parse(GetType(XMLParts), selectedNode.Text, True), XMLParts)
-                Me._Package.RemovePart(CType(customScrJavaMeni, Part.CustomUIParts))
+                Dim customUI As XMLParts = CType([Enum].Parse(GetType(XMLParts), selectedNode.Text, True), XMLParts)
+                Me._Package.RemovePart(CType(customUI, Part.CustomUIParts))
                 Me._IsModified(True)
                 Me.LoadExplorer()
                 Me._ParentForm.ClosePart(False)
             End If
         End If
 
-        selectedNode = Nothing
     End Sub
 
     Private Sub cmiRemoveImageFromPart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmiRemoveImageFromPart.Click
@@ -893,7 +884,6 @@ Public Class frmExplorer
                     If _IsValidDocument(sImage) Then
                         Dim ofrmD As New frmDocumentParent(sImage)
                         ofrmD.Show(frmMain.dckPanel)
-                        ofrmD = Nothing
                         frmMain.AddToRecent(sImage)
                         Return
                     End If
@@ -938,9 +928,8 @@ Public Class frmExplorer
                     Select Case (e.KeyCode)
                         Case Keys.Enter
                             If [Enum].IsDefined(GetType(XMLParts), Me.tvOutline.SelectedNode.Text) Then
-                                Dim customScrJavaMeni As XMLParts = CType([Enum].Parse(GetType(XMLParts), selectedNode.Text, True), XMLParts)
-                                Me._ParentForm.OpenPart(customScrJavaMeni)
-                                customScrJavaMeni = XMLParts.None
+                                Dim customUI As XMLParts = CType([Enum].Parse(GetType(XMLParts), selectedNode.Text, True), XMLParts)
+                                Me._ParentForm.OpenPart(customUI)
                             End If
                         Case Keys.Delete
                             If MsgBox(My.Resources.idsRemovePartFromPackage, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.ProductName) = MsgBoxResult.Yes Then
