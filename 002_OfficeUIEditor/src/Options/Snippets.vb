@@ -17,7 +17,7 @@ Namespace Options
         ''' <summary>
         ''' Returns the live list, not a copy; changes made through it change the stored snippets.
         ''' </summary>
-        Public ReadOnly Property a() As List(Of Snippet)
+        Public ReadOnly Property Items() As List(Of Snippet)
             Get
                 Return _Snippets
             End Get

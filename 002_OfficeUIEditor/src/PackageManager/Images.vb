@@ -103,9 +103,7 @@ Namespace PackageManager
                 Dim media As PackagePart = m_Part.ZipPart.Package.GetPart(target)
                 Dim imageToLoad As Stream = media.GetStream(FileMode.Open, _
                                                             FileAccess.Read)
-                Dim imgElement As Image = Image.FromStream(imageToLoad)
-
-                Return imgElement
+                Return Image.FromStream(imageToLoad)
             End Function
 
             ''' <summary>
@@ -124,8 +122,6 @@ Namespace PackageManager
                     ' Relationships whose target part is missing from the package are skipped, so
                     ' GetPart never fails on them.
                     If (m_Doc.Package.PartExists(imagePartUri)) Then
-                        Dim idParts() As String
-                        idParts = Split(imagePartUri.OriginalString, "/")
                         Dim imageToAdd As Stream = m_Doc.Package.GetPart( _
                             imagePartUri).GetStream(FileMode.Open, _
                                                     FileAccess.Read)
@@ -301,8 +297,6 @@ Namespace PackageManager
                             relMediaID.SourceUri, relMediaID.TargetUri)
 
                         If (m_Doc.Package.PartExists(imagePartUri)) Then
-                            Dim idParts() As String
-                            idParts = Split(imagePartUri.OriginalString, "/")
                             Dim imageToAdd As Stream = m_Doc.Package.GetPart( _
                                 imagePartUri).GetStream(FileMode.Open, _
                                                         FileAccess.Read)
@@ -350,13 +344,13 @@ Namespace PackageManager
                 ' Package parts are walked rather than relationships, so images that no
                 ' relationship points to are found too. Only parts whose content type contains
                 ' "image" count.
-                For Each doc As Packaging.PackagePart In m_Doc.Package.GetParts()
-                    If doc.ContentType.Contains("image") Then
-                        Dim imgPartUri As Uri = doc.Uri
+                For Each part As Packaging.PackagePart In m_Doc.Package.GetParts()
+                    If part.ContentType.Contains("image") Then
+                        Dim imgPartUri As Uri = part.Uri
 
                         If imgPartUri.OriginalString.Contains("customUI") = False Then
                             Dim idParts() As String
-                            idParts = Split(doc.Uri.OriginalString, "/")
+                            idParts = Split(part.Uri.OriginalString, "/")
                             Dim imageToAdd As Stream = _
                                 m_Doc.Package.GetPart(imgPartUri).GetStream(FileMode.Open, _
                                                                             FileAccess.Read)
@@ -394,7 +388,6 @@ Namespace PackageManager
 
                             imageToAdd.Close()
                             imageToAdd.Dispose()
-                            imgElement = Nothing
                         End If
                     End If
                 Next
@@ -410,13 +403,13 @@ Namespace PackageManager
             Friend Function GetImportedImages() As List(Of ImageContainer)
                 Dim imageCollection As New List(Of ImageContainer)
 
-                For Each doc As Packaging.PackagePart In m_Doc.Package.GetParts()
-                    If doc.ContentType.Contains("image") Then
-                        Dim imgPartUri As Uri = doc.Uri
+                For Each part As Packaging.PackagePart In m_Doc.Package.GetParts()
+                    If part.ContentType.Contains("image") Then
+                        Dim imgPartUri As Uri = part.Uri
                         ' These images are found by path, not through a part, so PartType is None.
                         If imgPartUri.OriginalString.Contains("customUI") Then
                             Dim idParts() As String
-                            idParts = Split(doc.Uri.OriginalString, "/")
+                            idParts = Split(part.Uri.OriginalString, "/")
                             Dim imageToAdd As Stream = _
                                 m_Doc.Package.GetPart(imgPartUri).GetStream(FileMode.Open, _
                                                                             FileAccess.Read)
@@ -438,7 +431,6 @@ Namespace PackageManager
 
                             imageToAdd.Close()
                             imageToAdd.Dispose()
-                            imgElement = Nothing
                         End If
                     End If
                 Next
@@ -695,13 +687,13 @@ Namespace PackageManager
             Public Function ExportImage(ByVal ImageName As String, _
                                         ByVal FileName As String) As Boolean
 
-                For Each doc As Packaging.PackagePart In m_Doc.Package.GetParts()
-                    If doc.ContentType.Contains("image") Then
-                        Dim imgPartUri As Uri = doc.Uri
+                For Each part As Packaging.PackagePart In m_Doc.Package.GetParts()
+                    If part.ContentType.Contains("image") Then
+                        Dim imgPartUri As Uri = part.Uri
 
                         If imgPartUri.OriginalString.Contains("customUI") Then
                             Dim idParts() As String
-                            idParts = Split(doc.Uri.OriginalString, "/")
+                            idParts = Split(part.Uri.OriginalString, "/")
 
                             ' The match is on the file name inside customUI, such as "logo.png"
                             ' for "/customUI/images/logo.png", not on a relationship id.
@@ -729,13 +721,13 @@ Namespace PackageManager
             ''' </summary>
             ''' <param name="filePath">Path to save location.</param>
             Public Function ExportMediaImage(ByVal id As String, ByVal filePath As String) As Boolean
-                For Each doc As Packaging.PackagePart In m_Doc.Package.GetParts()
-                    If doc.ContentType.Contains("image") Then
-                        Dim imgPartUri As Uri = doc.Uri
+                For Each part As Packaging.PackagePart In m_Doc.Package.GetParts()
+                    If part.ContentType.Contains("image") Then
+                        Dim imgPartUri As Uri = part.Uri
 
                         If imgPartUri.OriginalString.Contains("customUI") = False Then
                             Dim idParts() As String
-                            idParts = Split(doc.Uri.OriginalString, "/")
+                            idParts = Split(part.Uri.OriginalString, "/")
 
                             ' The id is the file name as listed by GetMediaImages, and only parts
                             ' outside customUI are searched.
@@ -890,9 +882,7 @@ Namespace PackageManager
             End Function
 
             Public Function OpenDialog() As OpenFileDialog
-                Dim dialog As OpenFileDialog = _CreateOpenDialog()
-
-                Return dialog
+                Return _CreateOpenDialog()
             End Function
 
         End Class
@@ -907,7 +897,6 @@ Namespace PackageManager
         ''' <returns>Content type corresponding to file extension.</returns>
         Private Shared Function _MapImageContentType(ByVal extension As String) As String
             Dim extensionToLower As String = extension.ToLower().TrimStart("."c)
-            Dim contentType As String = Nothing
 
             If extension Is Nothing Then Throw New ArgumentNullException("extension")
             If extension.Length = 0 Then Throw New ArgumentException(My.Resources.Resources.idsEmptyExtension)
@@ -919,8 +908,7 @@ Namespace PackageManager
                     Return "image/jpeg"
             End Select
 
-            contentType = "image/" & extensionToLower
-            Return contentType
+            Return "image/" & extensionToLower
 
         End Function
 

@@ -175,8 +175,6 @@ Namespace PackageManager
             ' The lookup goes through the document-level export. That export matches the file name
             ' inside customUI, not a relationship id.
             images.FromDocument.ExportImage(ImageName, FileName)
-
-            images = Nothing
         End Sub
 
 #End Region

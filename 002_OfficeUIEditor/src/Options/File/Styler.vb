@@ -370,12 +370,12 @@ Namespace Options.File
             ' Define write maker
             '-------------------------------------------------------
 
-            Dim xeWriter As New System.Text.UnicodeEncoding()
+            Dim encoding As New System.Text.UnicodeEncoding()
 
             '-------------------------------------------------------
             ' Define XmlTextWriter
             '-------------------------------------------------------
-            Dim _XmlWrite As New System.Xml.XmlTextWriter(Me.ConfigFilePath, xeWriter)
+            Dim _XmlWrite As New System.Xml.XmlTextWriter(Me.ConfigFilePath, encoding)
 
             '-------------------------------------------------------
             ' Define Xml parameters

@@ -72,7 +72,7 @@ Namespace Options.File
 
         Public Sub Read() Implements Actions.Read
 
-            Dim _HotKey As Snippet
+            Dim newSnippet As Snippet
 
             Me.SetDefaultValues()
 
@@ -90,20 +90,20 @@ Namespace Options.File
 
                                 If _XmlRead.AttributeCount > 0 AndAlso _XmlRead.Name = "Snippet" Then
 
-                                    _HotKey = New Snippet
+                                    newSnippet = New Snippet
 
                                     ' GetAttribute returns Nothing for a missing attribute. In the
                                     ' file the attribute is spelled "Shortcut".
-                                    _HotKey.Type = _XmlRead.GetAttribute("Type")
-                                    _HotKey.OfficeProduct = _XmlRead.GetAttribute("OfficeProduct")
-                                    _HotKey.ShortCut = _XmlRead.GetAttribute("Shortcut")
-                                    _HotKey.FullName = _XmlRead.GetAttribute("FullName")
+                                    newSnippet.Type = _XmlRead.GetAttribute("Type")
+                                    newSnippet.OfficeProduct = _XmlRead.GetAttribute("OfficeProduct")
+                                    newSnippet.ShortCut = _XmlRead.GetAttribute("Shortcut")
+                                    newSnippet.FullName = _XmlRead.GetAttribute("FullName")
                                     ' ReadElementString takes the element's text and moves past
                                     ' its end tag, and it throws if the element has child
                                     ' elements. Trim drops the indentation around the code.
-                                    _HotKey.RealCode = _XmlRead.ReadElementString.Trim
+                                    newSnippet.RealCode = _XmlRead.ReadElementString.Trim
 
-                                    _Snippets.Add(_HotKey)
+                                    _Snippets.Add(newSnippet)
 
                                 End If
 
