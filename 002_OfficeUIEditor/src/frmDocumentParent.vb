@@ -1552,27 +1552,6 @@ Public Class frmDocumentParent
     End Sub
 
     ''' <summary>
-    ''' Test to see if Image object can read the file as an Image object.
-    ''' </summary>
-    ''' <param name="fileName">Name of file or pseudo file name to be tested.</param>
-    ''' <returns>True if runtime provides an Image type or False if System.OutOfMemoryException
-    ''' occurs. </returns>
-    ''' <remarks></remarks>
-    <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1031:DoNotCatchGeneralExceptionTypes")> _
-    Private Function _IsValidImage(ByVal fileName As String)
-        Try
-            ' GDI+ reports an undecodable file as OutOfMemoryException; other exceptions, such as
-            ' a missing file, propagate to the caller.
-            ' The image is disposed at once, so the file is not left open.
-            Image.FromFile(fileName).Dispose()
-
-            Return True
-        Catch ex As System.OutOfMemoryException
-            Return False
-        End Try
-    End Function
-
-    ''' <summary>
     ''' Checks if the document is one that conforms to the main extensions supported by the Office Suite.
     ''' </summary>
     ''' <param name="fileName">Name of file or pseudo file name to be tested.</param>
