@@ -843,7 +843,6 @@ Public Class frmDocumentParent
 
         ' Did we find anything?
         If match.Success Then
-
             ' If value of captured group is 2 apostrophes, then we are searching for empty value.
             ' Otherwise, look for the line containing the XML element or attribute.
             If match.Groups(1).Value = "''" Then
