@@ -20,6 +20,8 @@ Public Class Scintilla
 
     Friend Shared ReadOnly StyleNames As String() = {"DEFAULT", "HTML.TAG", "HTML.ATTRIBUTE", "HTML.DOUBLESTRING", "HTML.SINGLESTRING", "HTML.COMMENT", "VBSCRIPT.COMMENT", "VBSCRIPT.KEYWORD", "VBSCRIPT.STRING"}
     Private Const Hidden As Integer = 255
+    ''' <summary>Style key of tabs outside comments and strings: DEFAULT's font struck through (a tab draws no stroke), see KerningFonts.</summary>
+    Private Const Indent As Integer = 254
     Private Shared ReadOnly VbKeywords As New HashSet(Of String)(("and as byval byref call case const dim do each else elseif end exit false for function if in is loop me new next not nothing or " &
         "private public rem select set step sub then to true until wend while with").Split(" "c), StringComparer.OrdinalIgnoreCase)
 
@@ -88,6 +90,11 @@ Public Class Scintilla
         AddHandler SearchText.KeyDown, AddressOf OnSearchKeyDown
         Margins.Layout()
         Box.Font = FontOf(0)
+    End Sub
+
+    ''' <summary>Sets Mono's table of kerning fonts aside for one that never takes the tabs' font.</summary>
+    Shared Sub New()
+        GetType(RichTextBox).Assembly.GetType("System.Windows.Forms.Line")?.GetField("kerning_fonts", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.SetValue(Nothing, New KerningFonts())
     End Sub
 
 #Region "Text and editing"
@@ -406,10 +413,11 @@ Public Class Scintilla
     Friend Sub Relex()
         Dim t As String = _text
         LineStarts = New List(Of Integer) From {0}
+        _charStyles = New Byte(t.Length - 1) {}
         For i As Integer = 0 To t.Length - 1
             If t(i) = vbLf Then LineStarts.Add(i + 1)
+            If t(i) = vbTab Then _charStyles(i) = Indent
         Next
-        _charStyles = New Byte(t.Length - 1) {}
         Dim states(t.Length) As Byte
         FoldEnds = New Dictionary(Of Integer, Integer)
         If Lexing.Lexer = Lexer.Xml Then LexXml(t, states) Else LexVb(t)
@@ -513,11 +521,12 @@ Public Class Scintilla
     End Function
 
     Friend Function FontOf(key As Integer) As Font
-        Dim st As Style = Styles(StyleNames(If(key = Hidden, 0, key)))
+        Dim st As Style = Styles(StyleNames(If(key >= Indent, 0, key)))
         Dim size As Single = If(key = Hidden, 1, Math.Max(1, st.Size + _zoom))
-        Dim fs As FontStyle = st.Flags
+        Dim fs As FontStyle = st.Flags Or If(key = Indent, FontStyle.Strikeout, FontStyle.Regular)
         Dim id As String = st.FontName & "|" & size & "|" & fs
         If Not _fonts.ContainsKey(id) Then _fonts(id) = New Font(st.FontName, size, fs)
+        If key = Indent Then KerningFonts.TabFonts.Add(_fonts(id).GetHashCode())
         Return _fonts(id)
     End Function
 
@@ -529,11 +538,13 @@ Public Class Scintilla
             If _text(i) = vbLf Then i += 1 : Continue While
             Dim k As Integer = _charStyles(i), j As Integer = i + 1
             While j < b AndAlso _text(j) <> vbLf AndAlso _charStyles(j) = k : j += 1 : End While
-            Dim st As Style = Styles(StyleNames(k))
+            Dim st As Style = Styles(StyleNames(If(k = Indent, 0, k)))
             Box.Select(i, j - i)
             Box.SelectionFont = FontOf(k)
             Box.SelectionColor = st.ForeColor
             Box.SelectionBackColor = st.BackColor
+            ' Mono takes a line's first tag for its measuring, and formatting leaves an empty tag of the old font first.
+            If k = Indent AndAlso (i = 0 OrElse _text(i - 1) = vbLf) Then Box.Select(i, 0) : Box.SelectionFont = FontOf(k)
             i = j
         End While
     End Sub
@@ -555,15 +566,15 @@ Public Class Scintilla
         _restylePending = False
         Dim fonts As New List(Of String), colors As New List(Of Color)
         Dim fmt(Hidden) As String
-        For k As Integer = 0 To StyleNames.Length
-            Dim key As Integer = If(k = StyleNames.Length, Hidden, k)
-            Dim st As Style = Styles(StyleNames(k Mod StyleNames.Length))
+        For k As Integer = 0 To StyleNames.Length + 1
+            Dim key As Integer = If(k < StyleNames.Length, k, If(k = StyleNames.Length, Hidden, Indent))
+            Dim st As Style = Styles(StyleNames(If(k < StyleNames.Length, k, 0)))
             If Not fonts.Contains(st.FontName) Then fonts.Add(st.FontName)
             Dim fore As Color = If(key = Hidden, Box.BackColor, st.ForeColor), back As Color = If(key = Hidden, Box.BackColor, st.BackColor)
             If Not colors.Contains(fore) Then colors.Add(fore)
             If Not colors.Contains(back) Then colors.Add(back)
-            fmt(key) = String.Format("\f{0}\fs{1}\cf{2}\highlight{3}{4}{5}{6} ", fonts.IndexOf(st.FontName), CInt(FontOf(key).SizeInPoints * 2),
-                                     colors.IndexOf(fore) + 1, colors.IndexOf(back) + 1, If(st.Bold, "\b", "\b0"), If(st.Italic, "\i", "\i0"), If(st.Underline, "\ul", "\ulnone"))
+            fmt(key) = String.Format("\f{0}\fs{1}\cf{2}\highlight{3}{4}{5}{6}{7} ", fonts.IndexOf(st.FontName), CInt(FontOf(key).SizeInPoints * 2),
+                                     colors.IndexOf(fore) + 1, colors.IndexOf(back) + 1, If(st.Bold, "\b", "\b0"), If(st.Italic, "\i", "\i0"), If(st.Underline, "\ul", "\ulnone"), If(key = Indent, "\strike", "\strike0"))
         Next
         Dim sb As New System.Text.StringBuilder("{\rtf1\ansi\deff0{\fonttbl")
         For i As Integer = 0 To fonts.Count - 1
@@ -683,6 +694,22 @@ Public Class Scintilla
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
     End Sub
 
+End Class
+
+''' <summary>
+''' Takes the place of Mono's table of the fonts its text boxes measure as kerning ones (a ligature such as
+''' "ffi" is enough to enter one). On a line whose first font is in it, Mono measures the text before each
+''' character in one piece, tabs included, and then adds the tabs again. The tabs' own font is never entered,
+''' so lines that start with a tab are measured a character at a time.
+''' </summary>
+Friend Class KerningFonts
+    Inherits System.Collections.Hashtable
+
+    Friend Shared ReadOnly TabFonts As New HashSet(Of Integer)
+
+    Public Overrides Sub Add(key As Object, value As Object)
+        If Not TabFonts.Contains(CInt(key)) Then MyBase.Add(key, value)
+    End Sub
 End Class
 
 ''' <summary>The RichTextBox inside the control; hands shortcut keys and typed characters to it.</summary>

@@ -77,6 +77,15 @@ Public Class EditorTests
         Assert.Contains("onAction?1", words)
         Assert.Equal(Not office, words.Contains("backstage?0"))
         Assert.Contains("<", wnd.Editor.AutoComplete.TriggerChars)
+        ' Behind tabs, a token's characters stand a character's width apart, whether the new text is
+        ' styled in place or, past 40 lines, anew.
+        Dim box As RichTextBox = UI.Controls(wnd.Editor).OfType(Of RichTextBox)().Single()
+        Dim x As Func(Of Integer, Integer) = Function(i) box.GetPositionFromCharIndex(i).X
+        For Each count As Integer In {1, 41}
+            wnd.Editor.Text = Ribbon(office, String.Join(vbLf, Enumerable.Repeat(vbTab & vbTab & vbTab & "<button id=""b1""/>", count)))
+            Dim token As Integer = wnd.Editor.Text.LastIndexOf("<button")
+            Assert.Equal(8 * (x(1) - x(0)), x(token + 8) - x(token))
+        Next
         Close(wnd)
     End Sub
 
