@@ -186,9 +186,18 @@ Public Class GoToActions
             f.Controls.AddRange(New Control() {New Label With {.Text = "Line number (1 - " & _owner.LineCount & "):", .AutoSize = True, .Location = New Point(10, 10)}, num, ok, cancel})
             f.AcceptButton = ok
             f.CancelButton = cancel
+            AddHandler f.Shown, Sub() num.Select(0, num.Text.Length)
             If f.ShowDialog(_owner.FindForm()) <> DialogResult.OK Then Return
             _owner.SelectRange(_owner.LineStarts(CInt(num.Value) - 1), 0)
             _owner.Box.Focus()
+            ' Mono activates the main window again once the dialog has gone, which gives the focus to the first control
+            ' of the editor's window: the box takes it back once.
+            Dim refocus As EventHandler = Nothing
+            refocus = Sub()
+                          RemoveHandler _owner.Box.LostFocus, refocus
+                          _owner.BeginInvoke(New MethodInvoker(Sub() If _owner.FindForm()?.ContainsFocus Then _owner.Box.Focus()))
+                      End Sub
+            AddHandler _owner.Box.LostFocus, refocus
         End Using
     End Sub
 End Class

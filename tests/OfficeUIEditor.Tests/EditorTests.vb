@@ -240,12 +240,17 @@ Public Class EditorTests
         boxes(1).Text = "toggleButton"
         UI.Controls(dlg).OfType(Of Button)().First(Function(b) b.Text = "Replace All").PerformClick()
         Assert.Equal(2, wnd.Editor.Text.Split(New String() {"<toggleButton id"}, StringSplitOptions.None).Length - 1)
+        ' Go To: the number typed replaces the current line's, and the keys go back into the editor.
         UI.Answer(Sub(f)
-                      UI.Controls(f).OfType(Of NumericUpDown)().Single().Value = 2
+                      UI.Controls(f).OfType(Of TextBox)().Single().SelectedText = "2"
                       UI.Click("OK")(f)
                   End Sub)
         main.miGoTo.PerformClick()
         Assert.Equal(1, wnd.Editor.Caret.LineNumber)
+        ' The window manager hands the focus back to the main window's active control once the dialog has gone.
+        main.ActiveControl.Focus()
+        UI.Pump()
+        Assert.True(UI.Controls(wnd.Editor).OfType(Of RichTextBox)().Single().Focused)
         dlg.Dispose()
         Close(wnd)
     End Sub
