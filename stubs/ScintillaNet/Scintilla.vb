@@ -525,8 +525,10 @@ Public Class Scintilla
         Dim size As Single = If(key = Hidden, 1, Math.Max(1, st.Size + _zoom))
         Dim fs As FontStyle = st.Flags Or If(key = Indent, FontStyle.Strikeout, FontStyle.Regular)
         Dim id As String = st.FontName & "|" & size & "|" & fs
-        If Not _fonts.ContainsKey(id) Then _fonts(id) = New Font(st.FontName, size, fs)
-        If key = Indent Then KerningFonts.TabFonts.Add(_fonts(id).GetHashCode())
+        If Not _fonts.ContainsKey(id) Then
+            _fonts(id) = New Font(st.FontName, size, fs)
+            If key = Indent Then KerningFonts.TabFonts.Add(_fonts(id).GetHashCode())
+        End If
         Return _fonts(id)
     End Function
 
